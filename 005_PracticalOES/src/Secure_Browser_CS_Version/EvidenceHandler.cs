@@ -1,0 +1,9 @@
+namespace PracticalOES.Secure_Browser_CS_Version
+{
+    class EvidenceHandler
+    {
+        public EvidenceHandler()
+        {
+        }
+    }
+}

@@ -1,0 +1,59 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.IO
+Imports System.Data.OleDb
+Imports System.Diagnostics
+Imports INSPIREPQ
+Imports System.Drawing.Printing
+Imports WMPLib
+Imports System.Data.SqlClient
+Imports PracticalOESServiceLayer
+Imports Newtonsoft.Json
+
+Namespace PracticalOES
+Partial Public Class frmPerformPractical
+    Inherits System.Windows.Forms.Form
+
+    Private Sub startTrackerX()
+
+        Try
+            trackerXJsonFile = My.Application.Info.DirectoryPath + "\TrackerX\json\" + DateTime.Now.Ticks.ToString() + ".json"
+            trackerApplicationId = Process.Start(My.Application.Info.DirectoryPath + "\TrackerX\TrackerX.exe", trackerXJsonFile).Id
+            Process.GetProcessById(trackerApplicationId).WaitForInputIdle()
+        Catch ex As Exception
+            objLog.WriteToErrorLog(ex.Message, ex.StackTrace, "ERROR")
+            MessageBox.Show(ex.Message, "Program Error Message!!! Contact your Support Executive", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            blReloadPracticalQuestion = True
+            appCloseReason = 0
+        End Try
+    End Sub
+
+    Private Sub startTemplateApplication()
+
+        Try
+            If strPRFileName <> "" And strPRFileName <> "null" And IsDBNull(strPRFileName) = False And Not String.IsNullOrEmpty(strPRFileName) And Not String.IsNullOrWhiteSpace(strPRFileName) Then
+
+                Dim templatesFolder As String = IO.Path.GetFullPath(My.Application.Info.DirectoryPath + "\TrackerX\templates\")
+                trackerXTemplateFile = IO.Path.GetFullPath(IO.Path.Combine(templatesFolder, strPRFileName))
+                If Not trackerXTemplateFile.StartsWith(templatesFolder, StringComparison.OrdinalIgnoreCase) Then
+                    Throw New IO.IOException("Invalid template file name: " + strPRFileName)
+                End If
+                If (IO.File.Exists(trackerXTemplateFile)) Then
+                    IO.File.Delete(trackerXTemplateFile)
+                End If
+                My.Computer.Network.DownloadFile(oesAppUrl + "resources/WebFiles/images/" + strPRFileName, trackerXTemplateFile)
+                templateApplicationId = Process.Start(trackerXTemplateFile).Id
+                Process.GetProcessById(templateApplicationId).WaitForInputIdle()
+            End If
+        Catch ex As Exception
+            objLog.WriteToErrorLog(ex.Message, ex.StackTrace, "ERROR")
+            MessageBox.Show(ex.Message, "Program Error Message!!! Contact your Support Executive", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            blReloadPracticalQuestion = True
+            appCloseReason = 0
+        End Try
+    End Sub
+
+
+End Class
+End Namespace
