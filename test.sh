@@ -1,0 +1,24 @@
+#!/usr/bin/env bash
+# Builds every project and runs every test project under Mono and Xvfb.
+# Ends with "N passed, N failed" and exits non-zero on a failure.
+set -u
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build PracticalOES.sln -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+mkdir -p test-results
+passed=0; failed=0
+for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
+  name=$(basename "$dll" .dll)
+  rm -f "test-results/$name.xml"
+  timeout 1200 xvfb-run -a -s "-screen 0 1366x768x24" mono "$runner" "$dll" -noshadow -parallel none -xml "test-results/$name.xml"
+  if [ -f "test-results/$name.xml" ]; then
+    p=$(grep -o '<assembly [^>]*' "test-results/$name.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
+    f=$(grep -o '<assembly [^>]*' "test-results/$name.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
+    passed=$((passed + ${p:-0})); failed=$((failed + ${f:-1}))
+  else
+    echo "$name: the runner ended without results"; failed=$((failed + 1))
+  fi
+done
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ] && [ "$passed" -gt 0 ]
