@@ -43,6 +43,14 @@ namespace Secure_Browser_CS_Version
             }
         }
 
+        /// <summary>
+        /// Runs the action on the control's UI thread and waits for it.
+        /// </summary>
+        public static void InvokeOnUiThread(this Control control, Action action)
+        {
+            control.Invoke(action);
+        }
+
     }
 
 }

@@ -8,7 +8,7 @@ namespace Secure_Browser_CS_Version
     /// Hands every resource request a new CustomResourceRequestHandler, so the timer dictionary is
     /// per handler and only the static error flag is shared.
     /// </summary>
-    public class CustomRequestHandler : RequestHandler
+    public class CustomRequestHandler : CefSharp.Handler.RequestHandler
     {
         private readonly Form mainForm;
 

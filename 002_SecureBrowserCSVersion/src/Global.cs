@@ -4,9 +4,6 @@ using System.Windows.Forms;
 using System.Reflection;
 using System.Security.Cryptography;
 using Microsoft.Win32;
-using Interop;
-using SBAgent;
-using CYRIRIO_VAA;
 
 namespace Secure_Browser_CS_Version
 {
@@ -38,6 +35,9 @@ namespace Secure_Browser_CS_Version
 		internal int eventId;
 		internal List<String> blockedAppsDescriptionKeyword = new List<string>() { "Ammyy", "AnyDesk", "TeamViewer", "Firefox", "Google Chrome", "Internet Explorer", "Skype" };
 		public Dictionary<string, string> cmdArgs = new Dictionary<string, string>();
+		public Dictionary<string, string> eraParameters = new Dictionary<string, string>();
+		public List<string> cameraList;
+		public string cameraListJson;
 
 		string _currentURL;
 		public string currentURL {

@@ -1,10 +1,6 @@
 using CefSharp;
-using DirectShowLib;
 using EvidenceRepository;
-using CYRIRIOBlackBoxLibrary;
 using Newtonsoft.Json;
-using Practical;
-using Practical.MCQs;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -19,7 +15,6 @@ using System.Web;
 using System.Windows;
 using System.Windows.Forms;
 using System.Xml;
-using TripleDESEncryption;
 using UpdaterDotNET;
 using static Secure_Browser_CS_Version.clsGetSettings;
 

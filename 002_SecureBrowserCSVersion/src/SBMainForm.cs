@@ -1,5 +1,4 @@
 using EvidenceRepository;
-using DirectShowLib;
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -21,7 +20,6 @@ using Secure_Browser_CS_Version;
 using System.Management;
 using System.Globalization;
 using Microsoft.VisualBasic.Devices;
-using Updater.NET;
 
 namespace Secure_Browser_CS_Version
 {
@@ -116,6 +114,10 @@ namespace Secure_Browser_CS_Version
                         venueCodeBackgroundWorker.RunWorkerCompleted += new RunWorkerCompletedEventHandler(setVenueCodeWorkerCompleted);
                         venueCodeBackgroundWorker.RunWorkerAsync();
                     }
+                    Task.Factory.StartNew(() =>
+                    {
+                        ApplicationConfiguration.Instance.startUploadProcess();
+                    });
                     _continue = true;
                     lblversioninfo.Text = Application.ProductName+" Version "+Application.ProductVersion;
                     string resultOnlineMode = ApplicationConfiguration.Instance.getConfigSetting<string>(ApplicationConfiguration.ConfigKey.examClientLocalization);

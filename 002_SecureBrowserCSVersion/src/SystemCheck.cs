@@ -10,7 +10,6 @@ using System.Threading;
 using System.IO;
 using Microsoft.Win32;
 using System.Management;
-using CYRIRIOUpdate;
 using System.Drawing.Imaging;
 using System.Reflection;
 

@@ -3,7 +3,6 @@ using System;
 using System.Drawing;
 using System.Drawing.Drawing2D;
 using System.Windows.Forms;
-using WindowsFormsApplication1;
 
 namespace Secure_Browser_CS_Version
 {

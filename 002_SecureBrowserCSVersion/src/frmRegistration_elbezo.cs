@@ -5,7 +5,6 @@ using System.Net;
 using System.Windows.Forms;
 using System.Xml;
 using System.ComponentModel;
-using SBAgent;
 using EvidenceRepository;
 
 namespace Secure_Browser_CS_Version

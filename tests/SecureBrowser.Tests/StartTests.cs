@@ -1,0 +1,49 @@
+using Microsoft.Win32;
+using Secure_Browser_CS_Version;
+using System;
+using System.Diagnostics;
+using System.Threading;
+using System.Windows.Forms;
+using Xunit;
+
+namespace SecureBrowser.Tests
+{
+    public class StartTests
+    {
+        [Fact]
+        public void StartOpensTheMainWindowOnTheExamAddress()
+        {
+            // A first start: the settings key is written from the "url" argument.
+            Registry.LocalMachine.DeleteSubKeyTree(Global.Instance.baseKey, false);
+            Thread program = new Thread(() => typeof(SBMainForm).Assembly.EntryPoint.Invoke(null, new object[] { new[] { "url=http://127.0.0.1:5999/OES/" } }));
+            program.SetApartmentState(ApartmentState.STA);
+            program.IsBackground = true;
+            program.Start();
+
+            SBMainForm mainForm = null;
+            Stopwatch waited = Stopwatch.StartNew();
+            while (waited.Elapsed < TimeSpan.FromSeconds(60))
+            {
+                mainForm = Global.Instance.mainForm;
+                if (mainForm != null && mainForm.Visible && mainForm.webView != null && mainForm.webView.IsBrowserInitialized && !mainForm.webView.IsLoading)
+                {
+                    break;
+                }
+                Thread.Sleep(200);
+            }
+
+            Assert.NotNull(mainForm);
+            Assert.True(mainForm.Visible);
+            Assert.True(mainForm.webView.IsBrowserInitialized);
+            Assert.Equal("http://127.0.0.1:5999/OES/login/eventSelection", mainForm.webView.Address);
+
+            mainForm.Invoke(new Action(() =>
+            {
+                Global.Instance.appCloseFlg = true;
+                Application.Exit();
+            }));
+            Assert.True(program.Join(TimeSpan.FromSeconds(30)));
+            Registry.LocalMachine.DeleteSubKeyTree(Global.Instance.baseKey, false);
+        }
+    }
+}
