@@ -55,6 +55,7 @@ namespace PracticalOESServiceLayer
                         PracticalQuestionForID.ReadXml(new XmlTextReader(new StringReader(xml)) { XmlResolver = null });
                     }
                 }
+                clientResponse.Close();
             }
             catch (Exception ex)
             {
@@ -92,6 +93,7 @@ namespace PracticalOESServiceLayer
                     PracticalQuestionForID.ReadXml(new XmlTextReader(new StringReader(xml)) { XmlResolver = null });
                 }
             }
+            clientResponse.Close();
             return PracticalQuestionForID;
         }
 
@@ -123,6 +125,7 @@ namespace PracticalOESServiceLayer
                     PracticalQuestionForID.ReadXml(new XmlTextReader(new StringReader(xml)) { XmlResolver = null });
                 }
             }
+            clientResponse.Close();
             return PracticalQuestionForID;
         }
 
@@ -133,7 +136,7 @@ namespace PracticalOESServiceLayer
             {
                 uri = new Uri(appURL + "practical/savecandidateAnswer?candidateExamId=" + candidateExamId + "&candidateExamItemId=" + candidateExamItemId + "&candId=" + candId
                     + "&fkExamEventID=" + fkExamEventID + "&itemID=" + itemID + "&isCorrect=" + isCorrect + "&marksPerItem=" + marksPerItem + "&negativeMarksPerItem=" + negativeMarksPerItem
-                    + "&answerJSONText=" + answerJSONText);
+                    + "&answerJSONText=" + Uri.EscapeDataString(answerJSONText ?? ""));
                 webRequest = WebRequest.Create(uri) as HttpWebRequest;
                 webRequest.Method = "POST";
                 webRequest.ContentType = "text/xml";
@@ -215,6 +218,7 @@ namespace PracticalOESServiceLayer
                 {
                     isResponseOk = false;
                 }
+                clientResponse.Close();
                 return isResponseOk;
             }
             catch (Exception ex)
@@ -353,6 +357,7 @@ namespace PracticalOESServiceLayer
                     PracticalQuestionForID.ReadXml(new XmlTextReader(new StringReader(xml)) { XmlResolver = null });
                 }
             }
+            clientResponse.Close();
             return PracticalQuestionForID;
         }
     }
