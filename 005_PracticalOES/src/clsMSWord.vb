@@ -2510,6 +2510,247 @@ Public Class clsMSWord
             Throw ex
         End Try
     End Function
+    Public Function bookmark() As String
+        Try
+            ' Name of the document's first bookmark; none gives Nothing.
+            bookmark = interop_MSWord.ActiveDocument.Bookmarks(1).Name
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function HyperlinksAddress() As String
+        Try
+            HyperlinksAddress = interop_MSWord.ActiveDocument.Hyperlinks(1).Address
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function NewDocumentcontent(ByVal m_line As String) As String
+        Try
+            Dim doc As Word.Document
+            Dim strArray As Object
+            strArray = Split(m_line, ",")
+            m_line = strArray(0)
+            doc = interop_MSWord.ActiveDocument
+            ' Only a document other than the one opened for the question counts as new, and the
+            ' text of its sentence m_line is returned.
+            If doc Is m_Doc Then Return ""
+            NewDocumentcontent = doc.Sentences(CInt(m_line)).Text.Trim
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function HyperLinkText(ByVal m_line As String, Optional ByVal m_Word As Byte = 0) As String
+        Try
+            'Split line and word
+            Dim doc As Word.Document
+            Dim strArray As Object
+            strArray = Split(m_line, ",")
+            m_line = strArray(0)
+            m_Word = strArray(1)
+            doc = interop_MSWord.ActiveDocument
+            With doc
+                If m_Word = 0 Then
+                    HyperLinkText = doc.Sentences(CInt(m_line)).Hyperlinks(1).TextToDisplay
+                Else
+                    HyperLinkText = doc.Sentences(CInt(m_line)).Words(m_Word).Hyperlinks(1).TextToDisplay
+                End If
+            End With
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function WaterMark() As String
+        Try
+            ' A watermark is a WordArt (text effect) shape in a header; its text is returned.
+            WaterMark = ""
+            For Each sec As Word.Section In interop_MSWord.ActiveDocument.Sections
+                For Each h As Word.HeaderFooter In sec.Headers
+                    For Each shape As Word.Shape In h.Shapes
+                        If shape.Type = Microsoft.Office.Core.MsoShapeType.msoTextEffect Then
+                            Return shape.TextEffect.Text
+                        End If
+                    Next
+                Next
+            Next
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function WaterMarkLayout() As Integer
+        Try
+            ' The watermark layout is its rotation: 315 for diagonal, 0 for horizontal.
+            For Each sec As Word.Section In interop_MSWord.ActiveDocument.Sections
+                For Each h As Word.HeaderFooter In sec.Headers
+                    For Each shape As Word.Shape In h.Shapes
+                        If shape.Type = Microsoft.Office.Core.MsoShapeType.msoTextEffect Then
+                            Return CInt(shape.Rotation)
+                        End If
+                    Next
+                Next
+            Next
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function QuoteTextBox(ByVal m_Shape As String, Optional ByVal m_Text As String = "") As Boolean
+        Try
+            ' Callers pass "shape,text": True when that shape is a text box holding the text.
+            Dim strArray As Object
+            strArray = Split(m_Shape, ",")
+            m_Shape = strArray(0)
+            m_Text = strArray(1)
+            With interop_MSWord.ActiveDocument.Shapes(CInt(m_Shape))
+                If .Type = Microsoft.Office.Core.MsoShapeType.msoTextBox Then
+                    QuoteTextBox = IIf(LCase(.TextFrame.TextRange.Text.Trim) = LCase(m_Text.Trim), True, False)
+                End If
+            End With
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function TabStops() As Single
+        Try
+            ' Position of the first tab stop of the first paragraph, in inches.
+            TabStops = Math.Round(CDbl(interop_MSWord.ActiveDocument.Paragraphs(1).TabStops(1).Position / 72), 2)
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function BookMarkWord(ByVal m_line As String, Optional ByVal m_Word As Byte = 0) As String
+        Try
+            'Split line and word
+            Dim doc As Word.Document
+            Dim strArray As Object
+            strArray = Split(m_line, ",")
+            m_line = strArray(0)
+            m_Word = strArray(1)
+            doc = interop_MSWord.ActiveDocument
+            With doc
+                If m_Word = 0 Then
+                    BookMarkWord = doc.Sentences(CInt(m_line)).Bookmarks(1).Name
+                Else
+                    BookMarkWord = doc.Sentences(CInt(m_line)).Words(m_Word).Bookmarks(1).Name
+                End If
+            End With
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function ContentControlCheckBox(ByVal m_Control As String) As Boolean
+        Try
+            Dim strArray As Object
+            strArray = Split(m_Control, ",")
+            m_Control = strArray(0)
+            If interop_MSWord.ActiveDocument.ContentControls(CInt(m_Control)).Type = Word.WdContentControlType.wdContentControlCheckBox Then
+                ContentControlCheckBox = True
+            Else
+                ContentControlCheckBox = False
+            End If
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function ContentControlPicture(ByVal m_Control As String) As Boolean
+        Try
+            Dim strArray As Object
+            strArray = Split(m_Control, ",")
+            m_Control = strArray(0)
+            If interop_MSWord.ActiveDocument.ContentControls(CInt(m_Control)).Type = Word.WdContentControlType.wdContentControlPicture Then
+                ContentControlPicture = True
+            Else
+                ContentControlPicture = False
+            End If
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function TableContentControlDate(ByVal m_Row As String, Optional ByVal m_Col As Short = 0) As Boolean
+        Try
+            ' Callers pass "row,col" of table 1; the cell's first content control is checked.
+            Dim strArray As Object
+            strArray = Split(m_Row, ",")
+            m_Row = strArray(0)
+            m_Col = strArray(1)
+            If interop_MSWord.ActiveDocument.Tables(1).Cell(CInt(m_Row), m_Col).Range.ContentControls(1).Type = Word.WdContentControlType.wdContentControlDate Then
+                TableContentControlDate = True
+            Else
+                TableContentControlDate = False
+            End If
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function TableContentControlPicture(ByVal m_Row As String, Optional ByVal m_Col As Short = 0) As Boolean
+        Try
+            Dim strArray As Object
+            strArray = Split(m_Row, ",")
+            m_Row = strArray(0)
+            m_Col = strArray(1)
+            If interop_MSWord.ActiveDocument.Tables(1).Cell(CInt(m_Row), m_Col).Range.ContentControls(1).Type = Word.WdContentControlType.wdContentControlPicture Then
+                TableContentControlPicture = True
+            Else
+                TableContentControlPicture = False
+            End If
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function TableContentControlDropDownList(ByVal m_Row As String, Optional ByVal m_Col As Short = 0) As Boolean
+        Try
+            Dim strArray As Object
+            strArray = Split(m_Row, ",")
+            m_Row = strArray(0)
+            m_Col = strArray(1)
+            If interop_MSWord.ActiveDocument.Tables(1).Cell(CInt(m_Row), m_Col).Range.ContentControls(1).Type = Word.WdContentControlType.wdContentControlDropdownList Then
+                TableContentControlDropDownList = True
+            Else
+                TableContentControlDropDownList = False
+            End If
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function TableContentControlPlainText(ByVal m_Row As String, Optional ByVal m_Col As Short = 0) As Boolean
+        Try
+            Dim strArray As Object
+            strArray = Split(m_Row, ",")
+            m_Row = strArray(0)
+            m_Col = strArray(1)
+            If interop_MSWord.ActiveDocument.Tables(1).Cell(CInt(m_Row), m_Col).Range.ContentControls(1).Type = Word.WdContentControlType.wdContentControlText Then
+                TableContentControlPlainText = True
+            Else
+                TableContentControlPlainText = False
+            End If
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function TemplateName() As String
+        Try
+            ' AttachedTemplate is an Object, so Name is bound at run time.
+            TemplateName = interop_MSWord.ActiveDocument.AttachedTemplate.Name
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function WordArtColor(ByVal m_Shape As String) As String
+        Try
+            ' Text fill colour of the given shape, as a colour name like GetPageBgColor.
+            Dim strArray As Object
+            strArray = Split(m_Shape, ",")
+            m_Shape = strArray(0)
+            Dim clr As Color = Color.FromArgb(interop_MSWord.ActiveDocument.Shapes(CInt(m_Shape)).TextFrame.TextRange.Font.Fill.ForeColor.RGB)
+            WordArtColor = clr.Name
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function ImageHorizontalFlip(ByVal m_Shape As String) As Boolean
+        Try
+            Dim strArray As Object
+            strArray = Split(m_Shape, ",")
+            m_Shape = strArray(0)
+            If interop_MSWord.ActiveDocument.Shapes(CInt(m_Shape)).HorizontalFlip = Microsoft.Office.Core.MsoTriState.msoTrue Then
+                ImageHorizontalFlip = True
+            Else
+                ImageHorizontalFlip = False
+            End If
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function ShapeRotation(ByVal m_Shape As String) As Integer
+        Try
+            Dim strArray As Object
+            strArray = Split(m_Shape, ",")
+            m_Shape = strArray(0)
+            ShapeRotation = CInt(interop_MSWord.ActiveDocument.Shapes(CInt(m_Shape)).Rotation)
+        Catch ex As Exception
+        End Try
+    End Function
 
 End Class
 End Namespace
