@@ -43,9 +43,6 @@ Partial Public Class frmPerformPractical
     Dim blAnswerStatus As Boolean
     Dim blnPracSaveStatus As Boolean
 
-    Public Sub j()
-    End Sub
-
     Public Sub New(ByRef list As Dictionary(Of String, Object))
         MyBase.New()
         ' appCloseReason lives outside this form. It is reset here so that a value from an earlier
@@ -226,10 +223,6 @@ Partial Public Class frmPerformPractical
             frFooter.Close()
         End If
 
-        ' The current user's SID is used by the Outlook branch. An OUTLOOK process is killed only
-        ' when GetProcessInfoByPID returns this same SID.
-        Dim currentUsrSID As System.Security.Principal.SecurityIdentifier = System.Security.Principal.WindowsIdentity.GetCurrent().User
-        Dim structSID As String = currentUsrSID.Value
         ' Categories are compared as exact strings. An unknown or Nothing category skips all
         ' application cleanup, but the form still returns to the exam client.
         If strSubjectCategory = "MS Windows" Then
@@ -337,6 +330,10 @@ Partial Public Class frmPerformPractical
                         Dim UnameStr As String = ""
                         Dim DomNameStr As String = ""
                         Dim UNameSID As String = GetProcessInfoByPID(iPID, UnameStr, DomNameStr)
+                        ' The current user's SID: an OUTLOOK process is killed only when
+                        ' GetProcessInfoByPID returns this same SID.
+                        Dim currentUsrSID As System.Security.Principal.SecurityIdentifier = System.Security.Principal.WindowsIdentity.GetCurrent().User
+                        Dim structSID As String = currentUsrSID.Value
                         If UNameSID = structSID Then
                             iProcess.Kill()
                             ' Only the first matching Outlook process of this user is killed. Any

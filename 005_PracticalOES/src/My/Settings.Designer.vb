@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:5080/")>  _
+        Public ReadOnly Property OESUrl() As String
+            Get
+                Return CType(Me("OESUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
