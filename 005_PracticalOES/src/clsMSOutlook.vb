@@ -814,7 +814,7 @@ Public Class clsMSOutlook
         outlookFolder = oNS.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderContacts)
 
         For i As Integer = 1 To outlookFolder.Items.Count
-            If LCase(outlookFolder.Items(i)) = LCase(m_String) Then
+            If LCase(outlookFolder.Items(i).Subject) = LCase(m_String) Then
                 Dim jContact As Outlook.ContactItem = outlookFolder.Items(i)
                 jContact.Delete()
                 Return 1

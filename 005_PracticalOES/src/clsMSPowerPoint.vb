@@ -48,9 +48,6 @@ Public Class clsMSPowerPoint
         Try
             loading.Show()
 
-            Dim loggedInUserSID As String
-            loggedInUserSID = Security.Principal.WindowsIdentity.GetCurrent.User.Value
-
             For Each thisProcess As Process In Process.GetProcesses
                 If thisProcess.ProcessName = "POWERPNT" Then
                     Return "EXIT"
@@ -82,8 +79,6 @@ Public Class clsMSPowerPoint
 
         Try
             loading.Show()
-            Dim loggedInUserSID As String
-            loggedInUserSID = Security.Principal.WindowsIdentity.GetCurrent.User.Value
 
             interop_MSPowerPoint = CreateObject("PowerPoint.Application")
             'Start PowerPoint

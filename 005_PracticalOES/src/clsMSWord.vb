@@ -592,8 +592,8 @@ Public Class clsMSWord
                 ' ConvertToText changes the document itself: this row of the first table is turned
                 ' into plain text with its cells joined by backticks. Later table checks therefore
                 ' see a table without this row. A cell that contains a backtick shifts every
-                ' following index. The column here is m_Col - 1, so m_Col is 1-based.
-                CellValue = Split(.ConvertToText("`").Text, "`")(m_Col - 1)
+                ' following index. The column here is m_Cell - 1, so the column is 1-based.
+                CellValue = Split(.ConvertToText("`").Text, "`")(m_Cell - 1)
             End With
         Catch ex As Exception
         End Try

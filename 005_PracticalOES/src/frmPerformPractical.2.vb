@@ -359,7 +359,7 @@ Partial Public Class frmPerformPractical
                 trackerObject2.Join()
                 loading.Hide()
                 ' A close reason of 0 left after both threads finish is treated as a failed start.
-                If appCloseReason = 0 Then
+                If appCloseReason = "0" Then
                     intCountReloadPRQuestions = intCountReloadPRQuestions + 1
                     Return False
                 End If

@@ -337,7 +337,6 @@ Partial Public Class frmPerformPractical
                             Exit For
                         End If
 
-                    End If
 
                     '*************** Imaged Based Question ********** 
                 ElseIf dvAnsStruct.Item(0)("Function_Name") = "GetDesktopCenterWallpaper" Then
@@ -380,6 +379,7 @@ Partial Public Class frmPerformPractical
                         Exit For
                     End If
 
+                    End If
                 End If
             Next
             ' These remain Nothing when there are no answer rows or no parameter rows, which is

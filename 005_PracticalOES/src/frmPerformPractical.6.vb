@@ -76,7 +76,7 @@ Partial Public Class frmPerformPractical
                                          " and ANSWER_CODE=" + dtF.Rows(cp)("ANSWER_CODE")
                         Dim dvP2 As DataView
 
-                        For j = 0 To dvP1.Count - 1
+                        For j = 0 To dvPa.Count - 1
 
                             dvP2 = dtP1.AsDataView()
                             ' Narrows the answer's values to the one parameter code at position j

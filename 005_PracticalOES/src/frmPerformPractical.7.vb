@@ -35,6 +35,7 @@ Partial Public Class frmPerformPractical
                     dtFunctionCode = dsAnswer.Tables(1)
                     dvFunctionCode = dtFunctionCode.AsDataView()
                     dvFunctionCode.RowFilter = "FUNCTION_CODE=" + dtMSOutlookCorrectAnswer.Rows(i)("FUNCTION_CODE")
+                    If dvFunctionCode.Count = 0 Then Continue For
                     dtParamCode = dsAnswer.Tables(2)
                     dvParamCode = dtParamCode.AsDataView()
                     dvParamCode.RowFilter = "FUNCTION_CODE=" + dvFunctionCode(0)("FUNCTION_CODE")
@@ -145,21 +146,19 @@ Partial Public Class frmPerformPractical
                 Next
 
                 dtMSOutlookCorrectAnswer.Dispose()
-                ' If no reference row or no parameter was processed, dvAnswer is still Nothing
-                ' here. The call then throws, and the Catch grades the answer as wrong.
-                dvAnswer.Dispose()
-                dtAnswer.Dispose()
+                ' These stay Nothing when no reference row or no parameter was processed.
+                dvAnswer?.Dispose()
+                dtAnswer?.Dispose()
                 dvFunctionCode.Dispose()
                 dtFunctionCode.Dispose()
-                dvParamCode.Dispose()
-                dtParamCode.Dispose()
+                dvParamCode?.Dispose()
+                dtParamCode?.Dispose()
                 dtMSOutlookCorrectAnswer.Dispose()
             End If
 
             dsAnswer.Dispose()
         Catch ex As Exception
-            ' Any failure, including no matching function row for dvFunctionCode(0), is shown to
-            ' the candidate and graded as wrong.
+            ' Any failure is shown to the candidate and graded as wrong.
             MessageBox.Show(ex.Message, "Programm Error Message!!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             blAnswerStatus = False
         End Try

@@ -19,7 +19,8 @@ Partial Public Class frmPerformPractical
 
         Try
             trackerXJsonFile = My.Application.Info.DirectoryPath + "\TrackerX\json\" + DateTime.Now.Ticks.ToString() + ".json"
-            trackerApplicationId = Process.Start(My.Application.Info.DirectoryPath + "\TrackerX\TrackerX.exe", trackerXJsonFile).Id
+            ' The path is quoted so that it stays one argument, also when the folder name has spaces.
+            trackerApplicationId = Process.Start(My.Application.Info.DirectoryPath + "\TrackerX\TrackerX.exe", """" + trackerXJsonFile + """").Id
             Process.GetProcessById(trackerApplicationId).WaitForInputIdle()
         Catch ex As Exception
             objLog.WriteToErrorLog(ex.Message, ex.StackTrace, "ERROR")

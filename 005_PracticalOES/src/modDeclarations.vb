@@ -76,10 +76,10 @@ Module modDeclarations
     ''' <param name="value">value</param>
     ''' <returns>Boolean</returns>
     ''' <remarks>Checks for DB Null value</remarks>
-    Public Function IsDBNull(ByVal value As String) As Boolean
-        ' Any casing of "null" and the empty string count as null, and so does Nothing, since VB
-        ' compares Nothing equal to "". Padded text such as " null" does not.
-        If LCase(value) = "null" Or LCase(value) = "" Then
+    Public Function IsDBNull(ByVal value As Object) As Boolean
+        ' A DBNull, any casing of "null" and the empty string count as null, and so does Nothing,
+        ' since VB compares Nothing equal to "". Padded text such as " null" does not.
+        If Information.IsDBNull(value) OrElse LCase(value) = "null" Or LCase(value) = "" Then
             Return True
         Else
             Return False
