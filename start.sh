@@ -1,6 +1,8 @@
 #!/usr/bin/env bash
 # Starts the exam-server stand-in on 127.0.0.1 and then one of the two programs:
-#   ./start.sh practical   PracticalOES (part 005) on its own
+#   ./start.sh practical [item]   PracticalOES (part 005) on its own, with the question of item 343992;
+#                                 with an item id of stubs/ExamServer/data (e.g. 344003) the stand-in serves
+#                                 that item's question and answers as item 343992
 #   ./start.sh browser     the secure browser (part 002)
 # Builds first when the programs are not built yet. Needs an X display (use xvfb-run on a server).
 set -u
@@ -8,14 +10,22 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 port=${EXAM_SERVER_PORT:-5080}
 case "${1:-}" in practical|browser) ;; *) echo "usage: $0 practical|browser"; exit 2;; esac
-[ -f 005_PracticalOES/src/bin/Debug/net48/PracticalOES.exe ] || dotnet build PracticalOES.sln -nologo -v q -clp:ErrorsOnly || exit 1
+[ -f 002_SecureBrowserCSVersion/bin/Debug/net48/Secure_Browser_CS_Version.exe ] || dotnet build PracticalOES.sln -nologo -v q -clp:ErrorsOnly || exit 1
 mkdir -p run
-mono stubs/ExamServer/bin/Debug/net48/ExamServer.exe "$port" run/saved-answers.log &
+rm -rf run/server && cp -r stubs/ExamServer/bin/Debug/net48 run/server
+if [ -n "${2:-}" ]; then
+  [ -d "run/server/data/$2" ] || { echo "no item $2 in stubs/ExamServer/data"; exit 2; }
+  rm -rf run/server/data/343992 && cp -r "run/server/data/$2" run/server/data/343992
+fi
+mono run/server/ExamServer.exe "$port" run/saved-answers.log &
 server=$!
 trap 'kill $server 2>/dev/null' EXIT
 sleep 1
 if [ "$1" = practical ]; then
   mono 005_PracticalOES/src/bin/Debug/net48/PracticalOES.exe
 else
-  mono 002_SecureBrowserCSVersion/bin/Debug/net48/SecureBrowser.exe "url=http://127.0.0.1:$port/OES/login/eventSelection"
+  # The browser writes its settings, the url among them, on its first start: each start begins with
+  # an empty registry of its own under run/, so the url argument always applies.
+  rm -rf run/registry && export MONO_REGISTRY_PATH="$PWD/run/registry"
+  mono 002_SecureBrowserCSVersion/bin/Debug/net48/Secure_Browser_CS_Version.exe "url=http://127.0.0.1:$port/OES/"
 fi

@@ -6,7 +6,9 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build PracticalOES.sln -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-mkdir -p test-results
+rm -rf test-results && mkdir -p test-results
+# The programs' registry settings go to a registry of the run's own.
+export MONO_REGISTRY_PATH="$PWD/test-results/registry"
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
