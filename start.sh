@@ -8,7 +8,7 @@
 set -u
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-port=${EXAM_SERVER_PORT:-5080}
+port=5080   # the port that the programs' settings name
 case "${1:-}" in practical|browser) ;; *) echo "usage: $0 practical|browser"; exit 2;; esac
 [ -f 002_SecureBrowserCSVersion/bin/Debug/net48/Secure_Browser_CS_Version.exe ] || dotnet build PracticalOES.sln -nologo -v q -clp:ErrorsOnly || exit 1
 mkdir -p run
