@@ -100,7 +100,7 @@ Public Class use_freeFormQuestionFooter
 
                     Dim img As Bitmap = practicalOESService.TakeScreenShot
                     finalOutputImg = destFilePath & "thb_" & destFileName & ".jpg"
-                    img.Save(finalOutputImg)
+                    img.Save(finalOutputImg, Imaging.ImageFormat.Jpeg)
 
                     frmMsg = New use_frmSuccess(True, blAnswerStatus, intExamFormHeight, intExamFormWidth, Not ApplicationCloser.Instance.OpeningForm.Left = 0, ApplicationCloser.Instance.OpeningForm.Top, currentSkillStep, Me)
                     frmMsg.Show()

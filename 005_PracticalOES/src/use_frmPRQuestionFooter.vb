@@ -121,7 +121,7 @@ Public Class use_frmPRQuestionFooter
                             finalOutputImg = destFilePath & "thb_" & destFileName & ".jpg"
 
 
-                            fullImg.Save(finalOutputImg)
+                            fullImg.Save(finalOutputImg, Imaging.ImageFormat.Jpeg)
 
                         End If
 

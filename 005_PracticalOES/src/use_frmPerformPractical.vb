@@ -168,11 +168,6 @@ Public Class use_frmPerformPractical
             freeFormFooter.Close()
         End If
 
-        ' SID of the Windows account running this program. A process is killed only when its owner
-        ' SID matches this value, so Office instances of other accounts on the machine are left
-        ' alone.
-        Dim sIDofCurUsr As String = System.Security.Principal.WindowsIdentity.GetCurrent.User.Value
-
         If strSubjectCategory = "MS Word" Then
             ' The close routine runs only when PreLoadSettings got as far as opening a document.
             ' The Word path always names testfile.doc, whatever file was opened.
@@ -184,6 +179,10 @@ Public Class use_frmPerformPractical
                 End If
             End If
             Try
+                ' SID of the Windows account running this program. A process is killed only when
+                ' its owner SID matches this value, so Office instances of other accounts on the
+                ' machine are left alone.
+                Dim sIDofCurUsr As String = System.Security.Principal.WindowsIdentity.GetCurrent.User.Value
                 ' Kills at most one WINWORD process: the first one whose owner SID matches the
                 ' current user. Further instances stay running. Errors here are logged and do not
                 ' stop the return to the exam client.
@@ -218,6 +217,7 @@ Public Class use_frmPerformPractical
             Try
                 ' Same rule as for Word: only the first EXCEL process owned by the current user is
                 ' killed.
+                Dim sIDofCurUsr As String = System.Security.Principal.WindowsIdentity.GetCurrent.User.Value
                 For Each runProcess As Process In Process.GetProcesses()
                     If runProcess.ProcessName = "EXCEL" Then
                         Dim dateCreated As Integer = runProcess.Id
@@ -244,6 +244,7 @@ Public Class use_frmPerformPractical
             End If
             Try
                 ' Same rule: only the first POWERPNT process owned by the current user is killed.
+                Dim sIDofCurUsr As String = System.Security.Principal.WindowsIdentity.GetCurrent.User.Value
                 For Each runProcess As Process In Process.GetProcesses
                     If runProcess.ProcessName = "POWERPNT" Then
                         Dim dateCreated As Integer = runProcess.Id

@@ -1,0 +1,155 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.ExceptionServices
+Imports System.Threading
+Imports System.Windows.Forms
+Imports Microsoft.Office.Interop
+Imports Xunit
+
+''' <summary>
+''' The guided practice ("use" and "diy") as its host opens it: the host encrypts the case study, sets
+''' the session values and calls ApplicationStart with its own form; the candidate works in the task
+''' and goes through the steps with the footer; closing the bar hands the return address to the host.
+''' </summary>
+Public Class GuidedPracticeTests
+    Private Const EraReturnUrl As String = "http://127.0.0.1/ERA/caseStudyStatus"
+    Private Const Parameters As String = "jobrole=DataEntryOperator&pid=7&skill=OfficeBasics"
+    Private Shared ReadOnly Portfolio As String = Path.Combine(Path.GetTempPath(), "GuidedPracticeTests") & Path.DirectorySeparatorChar
+
+    <Theory>
+    <InlineData("cs_word")>
+    <InlineData("cs_excel")>
+    <InlineData("cs_powerpoint")>
+    Public Sub AStepFailsUntilTheCandidateHasDoneItAndThenLeadsToTheNextStep(caseStudy As String)
+        Dim url = Practise(caseStudy, "use", Sub(bar, footer)
+                                                 Click(footer, "btnNext")
+                                                 Assert.Equal("Step 1 of 2", Find(footer, "lblStep").Text)
+                                                 Click(Application.OpenForms.OfType(Of use_frmFailure)().Single(), "Button1")
+                                                 DoStep(caseStudy, 1)
+                                                 Click(footer, "btnNext")
+                                                 Assert.Single(Application.OpenForms.OfType(Of use_frmSuccess)())
+                                                 Assert.Equal("Step 2 of 2", Find(footer, "lblStep").Text)
+                                                 Assert.Equal("Submit", Find(footer, "btnNext").Text)
+                                             End Sub)
+        Assert.StartsWith(EraReturnUrl & "?csid=" & caseStudy & "&csstatus=False&", url)
+    End Sub
+
+    <Fact>
+    Public Sub SubmitOnTheLastStepFinishesTheCaseStudyAndTheXHandsItsStatusToTheHost()
+        Dim url = Practise("cs_word", "diy", Sub(bar, footer)
+                                                 ' "diy" works on a copy of the task in the portfolio folder.
+                                                 Assert.Equal(Portfolio & "diy_DataEntryOperator_OfficeBasics_7_cs_word.docx", Session("interop_MSWord").ActiveDocument.FullName)
+                                                 DoStep("cs_word", 1)
+                                                 Click(footer, "btnNext")
+                                                 ' Next is free again once the success pop-up closes. It closes itself from
+                                                 ' its Move event when it has risen off the screen, which Mono's X11 driver
+                                                 ' cannot take (README), so here it is closed as the footer closes it.
+                                                 Application.OpenForms.OfType(Of use_frmSuccess)().Single().Button1_Click("Exit", EventArgs.Empty)
+                                                 Assert.False(Session("clicked"))
+                                                 DoStep("cs_word", 2)
+                                                 Click(footer, "btnNext")
+                                                 Assert.True(WaitFor(Function() Session("finalansStatus")))
+                                                 Assert.False(Find(footer, "btnNext").Enabled)
+                                                 ' The screenshot of the finished work is a JPEG, as its name says.
+                                                 Assert.Equal(New Byte() {&HFF, &HD8}, File.ReadAllBytes(Portfolio & "thb_DataEntryOperator_OfficeBasics_7_cs_word.jpg").Take(2))
+                                                 Click(bar, "lblExit")
+                                             End Sub)
+        Assert.Matches("^" & EraReturnUrl & "\?csid=cs_word&csstatus=True&tspent=\d+&" & Parameters & "$", url)
+    End Sub
+
+    ''' <summary>
+    ''' The candidate's work for a step of a case study, done in the Office application the practical opened.
+    ''' </summary>
+    Private Shared Sub DoStep(caseStudy As String, stepNo As Integer)
+        Select Case caseStudy & stepNo
+            Case "cs_word1"
+                Session("interop_MSWord").ActiveDocument.Range().Text = "© Sunrise Traders"
+            Case "cs_word2"
+                Session("interop_MSWord").ActiveDocument.Range().Font.Bold = -1
+            Case "cs_excel1"
+                Session("interop_MSExcel").Range("A1").Value = "Sales"
+            Case "cs_excel2"
+                Session("interop_MSExcel").Range("A1").Font.Size = 14
+            Case "cs_powerpoint1"
+                Session("interop_MSPowerPoint").ActivePresentation.Slides.Add(1, PowerPoint.PpSlideLayout.ppLayoutBlank).Shapes.AddTextbox(1, 10, 10, 400, 40)
+            Case "cs_powerpoint2"
+                Dim text = Session("interop_MSPowerPoint").ActivePresentation.Slides(1).Shapes(1).TextFrame.TextRange
+                text.Text = "Results"
+                text.Font.Size = 32
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Plays the host: encrypts the case study with the service layer, sets the session values as in a new
+    ''' process, opens the practical with its own form and lets the candidate act on the bar and footer.
+    ''' Closes the bar if the candidate left it open and returns the address it handed to the host. The
+    ''' practical runs on a thread of its own, so that an error message box fails the test instead of
+    ''' stopping the run.
+    ''' </summary>
+    Private Function Practise(caseStudy As String, practiceType As String, candidate As Action(Of use_frmPerformPractical, Form)) As String
+        ExamClientStandIn.Returned = Nothing
+        Dim failure As ExceptionDispatchInfo = Nothing
+        Dim ui As New Thread(Sub()
+                                 Try
+                                     Dim files = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Files")
+                                     Directory.CreateDirectory(Path.Combine(files, "xmlFiles"))
+                                     Dim encrypted = Path.Combine(files, "xmlFiles", If(practiceType = "diy", "DIY_", "") & caseStudy & ".xml")
+                                     Assert.True(New PracticalOESServiceLayer.PracticalOESServices(False).encryptFile(Path.Combine(files, "xmlFiles-plain", caseStudy & ".xml"), encrypted, Session("salt")))
+                                     If Directory.Exists(Portfolio) Then Directory.Delete(Portfolio, True)
+                                     Directory.CreateDirectory(Portfolio)
+                                     For Each value In New Dictionary(Of String, Object) From {
+                                         {"practicalType", practiceType}, {"csFileName", caseStudy}, {"eraReturnUrl", EraReturnUrl},
+                                         {"r_parametrs", Parameters}, {"r_laggrID", "laggrid=12"}, {"destFilePath", Portfolio},
+                                         {"finalansStatus", False}, {"clicked", False}}
+                                         GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(value.Key).SetValue(Nothing, value.Value)
+                                     Next
+                                     Dim host As New Form With {.Width = 1024, .Height = 700}
+                                     host.Show()
+                                     ApplicationCloser.Instance.OpeningForm = host
+                                     ApplicationCloser.Instance.AppInfo = ExamClientStandIn.AppInfo
+                                     Dim openingForm As Object = host
+                                     Dim start As New ApplicationStart(openingForm)
+                                     Application.DoEvents()
+                                     Dim bar = Application.OpenForms.OfType(Of use_frmPerformPractical)().Last()
+                                     candidate(bar, Application.OpenForms.Cast(Of Form)().Last(Function(f) TypeOf f Is use_frmPRQuestionFooter OrElse TypeOf f Is use_freeFormQuestionFooter))
+                                     If Not bar.IsDisposed Then bar.lblExit_Click(Nothing, EventArgs.Empty)
+                                     Assert.True(WaitFor(Function() ExamClientStandIn.Returned IsNot Nothing))
+                                     Assert.Same(host, ExamClientStandIn.Returned(0))
+                                     host.Dispose()
+                                 Catch ex As Exception
+                                     failure = ExceptionDispatchInfo.Capture(ex)
+                                 End Try
+                             End Sub) With {.IsBackground = True}
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Assert.True(ui.Join(TimeSpan.FromMinutes(2)), "The practical's thread was still busy after two minutes.")
+        failure?.Throw()
+        Return ExamClientStandIn.Returned(3)
+    End Function
+
+    Private Shared Function Find(form As Form, name As String) As Control
+        Return form.Controls.Find(name, True).Single()
+    End Function
+
+    ''' <summary>A click on a control of a form, as the candidate's.</summary>
+    Private Shared Sub Click(form As Form, name As String)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Find(form, name), {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A session value of the practical (modDeclarations).</summary>
+    Private Shared Function Session(name As String) As Object
+        Return GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+    End Function
+
+    ''' <summary>
+    ''' Runs this thread's messages until the condition holds, for at most the given seconds.
+    ''' </summary>
+    Private Shared Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
+        Dim waited = Stopwatch.StartNew()
+        While Not condition() AndAlso waited.Elapsed < TimeSpan.FromSeconds(seconds)
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+        Return condition()
+    End Function
+End Class
