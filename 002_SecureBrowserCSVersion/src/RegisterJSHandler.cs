@@ -162,7 +162,8 @@ namespace Secure_Browser_CS_Version
 
         public bool checkOESServerAddress(string serverUrl)
         {
-            if (((System.Net.HttpWebResponse)((System.Net.HttpWebRequest)System.Net.WebRequest.Create(serverUrl)).GetResponse()).StatusCode == HttpStatusCode.OK)
+            using (System.Net.HttpWebResponse response = (System.Net.HttpWebResponse)((System.Net.HttpWebRequest)System.Net.WebRequest.Create(serverUrl)).GetResponse())
+            if (response.StatusCode == HttpStatusCode.OK)
             {
                 return true;
             }
@@ -220,6 +221,7 @@ namespace Secure_Browser_CS_Version
                 }
 
                 System.Net.HttpWebResponse endResponse = (System.Net.HttpWebResponse)request.EndGetResponse(asynchronousResult);
+                response.Close();
             }
             catch (Exception e)
             {

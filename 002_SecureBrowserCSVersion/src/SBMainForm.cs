@@ -175,7 +175,7 @@ namespace Secure_Browser_CS_Version
                         dlgResult = ffrmRegistration_cyririo.ShowDialog(this);
                         break;
                     case "elbezo":
-                        frmRegistration_cyririo ffrmRegistration_elbezo = new frmRegistration_cyririo { StartPosition = FormStartPosition.CenterScreen };
+                        frmRegistration_elbezo ffrmRegistration_elbezo = new frmRegistration_elbezo { StartPosition = FormStartPosition.CenterScreen };
                         dlgResult = ffrmRegistration_elbezo.ShowDialog(this);
                         break;
                     case "embedOES":
@@ -313,6 +313,7 @@ namespace Secure_Browser_CS_Version
                             lblStatus.Text = "";
                         }
                     webView.LoadingStateChanged += webView_LoadingStateChanged;
+                    webView.AddressChanged += webView_AddressChanged;
 
                     if (_url!=null)
                     { 
@@ -544,6 +545,11 @@ settingPnlConfirm.Visible = false;
             catch (Exception ex)
             {
                 ErrorLogging.WriteErrorLog(ex);
+            }
+            finally
+            {
+                if (sr != null) sr.Close();
+                if (response != null) response.Close();
             }
         }
 

@@ -154,6 +154,7 @@ namespace Secure_Browser_CS_Version
                             // has been queued.
                             ApplicationConfiguration.Instance.RestrictedAccess(ApplicationConfiguration.Instance.getConfigSetting<bool>(ApplicationConfiguration.ConfigKey.guidedAccessReq), false);
                             ((SBMainForm)openingForm).Visible = true;
+                            openApps.Remove(CaptureEvidenceTestKey);
                             iscalledBefore = false;
                         }
                         break;

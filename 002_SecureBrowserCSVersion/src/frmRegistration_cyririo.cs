@@ -193,7 +193,7 @@ namespace Secure_Browser_CS_Version
                 throw ex;
             }
             finally{
-                this.InvokeOnUiThreadIfRequired(() => { 
+                this.InvokeOnUiThread(() => { 
                     txtOESIp.ReadOnly = false; 
                     btnAuth.Enabled = true; 
                     lblOESAuthFail.Visible = (txtOESIp.Enabled && isOESAuthFailed)?true:false;

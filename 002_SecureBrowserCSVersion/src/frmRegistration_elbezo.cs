@@ -230,7 +230,7 @@ namespace Secure_Browser_CS_Version
 			}catch(Exception exc) {
 				throw exc;
 			} finally {
-				this.InvokeOnUiThreadIfRequired(() => {
+				this.InvokeOnUiThread(() => {
 					txtOESIp.ReadOnly = false;
 					txtERAIp.ReadOnly = false;
 					btnAuth.Enabled = true;

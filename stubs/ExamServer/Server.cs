@@ -12,7 +12,9 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Sockets;
+using System.Security;
 using System.Text;
+using System.Text.RegularExpressions;
 using System.Threading;
 using System.Web;
 using System.Web.Script.Serialization;
@@ -49,6 +51,22 @@ namespace ExamServer
             handlers["practical/savecandidateAnswer"] = SaveCandidateAnswer;
             handlers["resources/WebFiles/images/"] = request => DataFile("images", Path.GetFileName(request.Path));
             handlers["ERA/"] = request => { Record(request); return new byte[0]; };
+            // The secure browser's start: the system check's speed file, time and update information
+            // (data/update.xml), the venue the server at the requested host is registered to, or the
+            // one named by venueCode (data/venues.xml), and the online event list (data/events.xml).
+            handlers["OES/examClient/speedTest"] = request => new byte[1024 * 1024];
+            handlers["OES/examClient/utcDateTime"] = request => Encoding.UTF8.GetBytes(DateTime.UtcNow.ToString("yyyy-MM-dd HH:mm:ss"));
+            handlers["OES/examClient/get"] = request => DataFile("", "update.xml");
+            handlers["OES/connectionParam/PostCon"] = handlers["OES//connectionParam/PostCon"] = Venue;
+            handlers["examClient/getEvents"] = request => DataFile("", "events.xml");
+            // The secure browser's main window and exam page: the supervisor password of the venue (as
+            // above), an event's settings (data/eventConfig.xml, the rows of eventId), the start-up update
+            // information with its installer (data/download), and each evidence file sent, recorded by name.
+            handlers["OES/examClient/getSupervisorPwd"] = SupervisorPassword;
+            handlers["OES/examClient/eventConfig"] = EventConfig;
+            handlers["OES/updater"] = request => DataFile("", "update.xml");
+            handlers["OES/examClient/download/"] = request => DataFile("download", Path.GetFileName(request.Path));
+            handlers["OES/examClient/uploadEvidence"] = request => { request.Query["file"] = Regex.Match(request.Body, "filename=\"([^\"]*)\"").Groups[1].Value; Record(request); return new byte[0]; };
         }
 
         public void Start(int port)
@@ -112,7 +130,9 @@ namespace ExamServer
         private static Request ReadRequest(Stream stream)
         {
             string[] requestLine = ReadLine(stream).Split(' ');
-            string[] target = requestLine[1].Split(new[] { '?' }, 2);
+            // Through a proxy the request names the whole address; it is answered whatever the host.
+            string address = requestLine[1].StartsWith("http://") ? requestLine[1].Substring(requestLine[1].IndexOf('/', 7)) : requestLine[1];
+            string[] target = address.Split(new[] { '?' }, 2);
             var request = new Request
             {
                 Method = requestLine[0],
@@ -182,6 +202,35 @@ namespace ExamServer
                 Record(request);
             }
             return Encoding.UTF8.GetBytes(saved ? "true" : "false");
+        }
+
+        private byte[] Venue(Request request)
+        {
+            var venues = new DataSet();
+            venues.ReadXml(Path.Combine(dataFolder, "venues.xml"));
+            string code = request.Query["venueCode"], host = request.Headers["Host"].Split(':')[0];
+            DataRow venue = venues.Tables[0].Rows.Cast<DataRow>().FirstOrDefault(row => code != null ? row["venueCode"].ToString() == code : row["host"].ToString() == host);
+            return venue == null ? null : Encoding.UTF8.GetBytes("<properties><entry key=\"*venueCode\">" + SecurityElement.Escape(venue["venueCode"].ToString())
+                + "</entry><entry key=\"*supervisorPassword\">" + SecurityElement.Escape(venue["supervisorPassword"].ToString()) + "</entry></properties>");
+        }
+
+        private byte[] SupervisorPassword(Request request)
+        {
+            var venues = new DataSet();
+            venues.ReadXml(Path.Combine(dataFolder, "venues.xml"));
+            DataRow venue = venues.Tables[0].Rows.Cast<DataRow>().FirstOrDefault(row => request.Query["venueCode"] == null || row["venueCode"].ToString() == request.Query["venueCode"]);
+            return Encoding.UTF8.GetBytes(venue == null ? "" : venue["supervisorPassword"].ToString());
+        }
+
+        private byte[] EventConfig(Request request)
+        {
+            var events = new DataSet();
+            events.ReadXml(Path.Combine(dataFolder, "eventConfig.xml"));
+            foreach (DataRow row in events.Tables[0].Rows.Cast<DataRow>().Where(row => row["EventId"].ToString() != request.Query["eventId"]).ToList())
+            {
+                row.Delete();
+            }
+            return Encoding.UTF8.GetBytes(events.GetXml());
         }
 
         private void Record(Request request)

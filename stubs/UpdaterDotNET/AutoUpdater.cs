@@ -1,7 +1,8 @@
 // Stand-in for the update library UpdaterDotNET (AutoUpdater). It fetches the update information
 // (<item><version/><url/></item>) from the address it is given, compares the version with the
 // program's, and raises CheckForUpdateEvent on a worker thread (null when the address cannot be read).
-// DownloadUpdate fetches the installer named by the information into the temp folder; it installs nothing.
+// DownloadUpdate fetches the installer named by the information (a url relative to the base address
+// is taken below it) into the temp folder; it installs nothing.
 using System;
 using System.IO;
 using System.Net;
@@ -46,7 +47,7 @@ namespace UpdaterDotNET
                     {
                         InstalledVersion = installed,
                         CurrentVersion = current,
-                        DownloadURL = url == null ? null : new Uri(new Uri(baseUrl), url).ToString(),
+                        DownloadURL = url == null ? null : new Uri(new Uri(baseUrl.TrimEnd('/') + "/"), url).ToString(),
                         IsUpdateAvailable = current != null && new Version(current) > installed
                     };
                 }

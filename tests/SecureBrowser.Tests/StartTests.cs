@@ -15,6 +15,8 @@ namespace SecureBrowser.Tests
         {
             // A first start: the settings key is written from the "url" argument.
             Registry.LocalMachine.DeleteSubKeyTree(Global.Instance.baseKey, false);
+            // The loading window of the update check may already belong to the other tests' UI thread.
+            clsGetSettings.isUpdaterRequired = "false";
             Thread program = new Thread(() => typeof(SBMainForm).Assembly.EntryPoint.Invoke(null, new object[] { new[] { "url=http://127.0.0.1:5999/OES/" } }));
             program.SetApartmentState(ApartmentState.STA);
             program.IsBackground = true;
@@ -43,6 +45,7 @@ namespace SecureBrowser.Tests
                 Application.Exit();
             }));
             Assert.True(program.Join(TimeSpan.FromSeconds(30)));
+            clsGetSettings.isUpdaterRequired = "true";
             Registry.LocalMachine.DeleteSubKeyTree(Global.Instance.baseKey, false);
         }
     }

@@ -64,25 +64,30 @@ namespace CefSharp.WinForms
             return IsBrowserInitialized ? browser : null;
         }
 
-        /// <summary>The browser is created with the control's window; then the start address loads.</summary>
+        /// <summary>
+        /// The browser is created with the control's window, once the code that created the window
+        /// has returned, as the engine creates it on its own; then the start address loads.
+        /// </summary>
         protected override void OnHandleCreated(EventArgs e)
         {
             base.OnHandleCreated(e);
-            if (!IsBrowserInitialized)
+            BeginInvoke(new Action(() =>
             {
-                IsBrowserInitialized = true;
-                IsBrowserInitializedChanged?.Invoke(this, EventArgs.Empty);
-                if (!string.IsNullOrEmpty(Address))
+                if (!IsBrowserInitialized)
                 {
-                    Load(Address);
+                    IsBrowserInitialized = true;
+                    IsBrowserInitializedChanged?.Invoke(this, EventArgs.Empty);
+                    if (!string.IsNullOrEmpty(Address))
+                    {
+                        Load(Address);
+                    }
                 }
-            }
+            }));
         }
 
         public void Load(string url)
         {
             Address = url;
-            AddressChanged?.Invoke(this, new AddressChangedEventArgs(browser, url));
             Invalidate();
             if (IsBrowserInitialized)
             {
@@ -93,6 +98,7 @@ namespace CefSharp.WinForms
 
         private void Navigate(string url)
         {
+            AddressChanged?.Invoke(this, new AddressChangedEventArgs(browser, url));
             LoadingStateChanged?.Invoke(this, new LoadingStateChangedEventArgs(browser, false, false, true));
             StatusMessage?.Invoke(this, new StatusMessageEventArgs(browser, url));
             CanExecuteJavascriptInMainFrame = false;
