@@ -9,11 +9,18 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 rm -rf test-results && mkdir -p test-results
 # The programs' registry settings go to a registry of the run's own.
 export MONO_REGISTRY_PATH="$PWD/test-results/registry"
+# One X display of the run's own for all test projects.
+for n in $(seq 90 140); do [ -e /tmp/.X$n-lock ] || break; done
+Xvfb ":$n" -screen 0 1366x768x24 -nolisten tcp >/dev/null 2>&1 &
+xvfb=$!
+trap 'kill $xvfb 2>/dev/null' EXIT
+for i in $(seq 100); do [ -S "/tmp/.X11-unix/X$n" ] && break; sleep 0.1; done
+export DISPLAY=":$n"
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   rm -f "test-results/$name.xml"
-  timeout 1200 xvfb-run -a -s "-screen 0 1366x768x24" mono "$runner" "$dll" -noshadow -parallel none -xml "test-results/$name.xml"
+  timeout 1200 mono "$runner" "$dll" -noshadow -parallel none -xml "test-results/$name.xml"
   if [ -f "test-results/$name.xml" ]; then
     p=$(grep -o '<assembly [^>]*' "test-results/$name.xml" | grep -o ' passed="[0-9]*"' | grep -o '[0-9]*')
     f=$(grep -o '<assembly [^>]*' "test-results/$name.xml" | grep -o ' failed="[0-9]*"' | grep -o '[0-9]*')
