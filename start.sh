@@ -27,5 +27,7 @@ else
   # The browser writes its settings, the url among them, on its first start: each start begins with
   # an empty registry of its own under run/, so the url argument always applies.
   rm -rf run/registry && export MONO_REGISTRY_PATH="$PWD/run/registry"
-  mono 002_SecureBrowserCSVersion/bin/Debug/net48/Secure_Browser_CS_Version.exe "url=http://127.0.0.1:$port/OES/"
+  # Other hosts than this machine (the online event lists, the exam servers registered by name) reach
+  # the stand-in through the process's proxy.
+  http_proxy="http://127.0.0.1:$port" mono 002_SecureBrowserCSVersion/bin/Debug/net48/Secure_Browser_CS_Version.exe "url=http://127.0.0.1:$port/OES/"
 fi

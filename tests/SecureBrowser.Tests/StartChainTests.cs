@@ -357,6 +357,83 @@ namespace SecureBrowser.Tests
 
         private static string BrowserAddress() => Ui.Wait(() => Global.Instance.mainForm?.webView?.Address);
 
+        [Fact]
+        public void LocalServerRegistrationFailsWithoutAnAnsweringServerAndOpensTheOneThatAnswers()
+        {
+            Settings("cyririo", "http://127.0.0.1:" + ExamServerFixture.FreePort() + "/OES/");
+            frmRegistration_cyririo registration = StartBrowser<frmRegistration_cyririo>();
+            Ui.Do(() => Ui.Get<RadioButton>(registration, "rdOffline").Checked = true);
+            Ui.Click(Ui.Get<Button>(registration, "btnStartPrcd"));
+            Assert.Equal(clsLocalization.getResource("ResIfExceptionCought"), Ui.Message());
+            Label adminSettings = Ui.Get<Label>(registration, "lblAdminSettings");
+            Ui.Wait(() => adminSettings.Visible && Ui.Get<Label>(registration, "lblOESRegCheckFail").Visible);
+            Ui.Click(adminSettings);
 
+            // No exam server answers on this machine.
+            TextBox host = Ui.Get<TextBox>(registration, "txtOESIp");
+            Ui.Type(host, "127.0.0.1");
+            Ui.Click(Ui.Get<Button>(registration, "btnAuth"));
+            Assert.Equal(clsLocalization.getResource("ResIfExceptionCought"), Ui.Message());
+            Assert.True(Ui.Do(() => registration.Visible && Ui.Get<Label>(registration, "lblOESAuthFail").Visible));
+
+            Ui.Type(host, "oes.venue.example");
+            Ui.Click(Ui.Get<Button>(registration, "btnAuth"));
+            Assert.Equal("http://oes.venue.example:2020/OES/login/eventSelection", BrowserAddress());
+            Assert.Equal("VENUE01", Global.Instance.venueCode);
+        }
+
+        [Fact]
+        public void SavedLocalServerIsCheckedAndOpened()
+        {
+            Settings("cyririo", "http://oes.venue.example:2020/OES/");
+            frmRegistration_cyririo registration = StartBrowser<frmRegistration_cyririo>();
+            Ui.Do(() => Ui.Get<RadioButton>(registration, "rdOffline").Checked = true);
+            Ui.Click(Ui.Get<Button>(registration, "btnStartPrcd"));
+            Assert.Equal("http://oes.venue.example:2020/OES/login/eventSelection", BrowserAddress());
+        }
+
+        [Fact]
+        public void OnlineEventRegistrationRefusesAWrongSupervisorPasswordAndOpensTheEvent()
+        {
+            Settings("cyririo", "");
+            frmRegistration_cyririo registration = StartBrowser<frmRegistration_cyririo>();
+            Ui.Do(() => Ui.Get<RadioButton>(registration, "rdOnline").Checked = true);
+            Ui.Click(Ui.Get<Button>(registration, "btnStartPrcd"));
+            DataGridView events = Ui.Get<DataGridView>(registration, "gvOnline");
+            Assert.Equal("Practical examination, December session", Ui.Wait(() => events.Visible ? events.Rows[0].Cells[0].Value : null));
+            Ui.Raise(events, "CellClick", new DataGridViewCellEventArgs(1, 0));
+
+            TextBox venueCode = Ui.Get<TextBox>(registration, "txtVenueCode"), password = Ui.Get<TextBox>(registration, "txtSuperVisorPwd");
+            Ui.Wait(() => Ui.Get<Panel>(registration, "pnlVenueCodeSetting").Visible);
+            Ui.Type(venueCode, "VENUE01");
+            Ui.Type(password, "supervisor02");
+            Ui.Click(Ui.Get<Button>(registration, "btnValidate"));
+            Assert.Equal(clsLocalization.getResource("ResPlChkVenueCodeNPwd"), Ui.Message());
+            Ui.Wait(() => venueCode.Text == "" && password.Text == "");
+
+            Ui.Type(venueCode, "VENUE01");
+            Ui.Type(password, "supervisor01");
+            Ui.Click(Ui.Get<Button>(registration, "btnValidate"));
+            Assert.Equal("http://oes.venue.example:2020/OES/examClient/login?examEventID=14", BrowserAddress());
+        }
+
+        [Fact]
+        public void EraRegistrationFailsForAnOesServerWithoutVenueAndOpensTheEraServer()
+        {
+            Settings("elbezo", "");
+            frmRegistration_elbezo registration = StartBrowser<frmRegistration_elbezo>();
+            Ui.Type(Ui.Get<TextBox>(registration, "txtERAIp"), "era.venue.example");
+            // The OES server given under the advance settings is registered to no venue yet.
+            Ui.Click(Ui.Get<Label>(registration, "lblAdvanceSetting"));
+            TextBox oes = Ui.Get<TextBox>(registration, "txtOESIp");
+            Ui.Type(oes, "new.venue.example");
+            Ui.Click(Ui.Get<Button>(registration, "btnAuth"));
+            Ui.Wait(() => !Ui.Get<System.ComponentModel.BackgroundWorker>(registration, "AuthBackgroundWorker").IsBusy);
+            Assert.True(Ui.Do(() => registration.Visible && Ui.Get<Label>(registration, "lblOESAuthFail").Visible && !Ui.Get<Label>(registration, "lblERAAuthFail").Visible));
+
+            Ui.Type(oes, "oes.venue.example");
+            Ui.Click(Ui.Get<Button>(registration, "btnAuth"));
+            Assert.Equal("http://era.venue.example:2020/ERA/login/eventSelection", BrowserAddress());
+        }
     }
 }

@@ -17,6 +17,9 @@ namespace SecureBrowser.Tests
             Registry.LocalMachine.DeleteSubKeyTree(Global.Instance.baseKey, false);
             // The loading window of the update check may already belong to the other tests' UI thread.
             clsGetSettings.isUpdaterRequired = "false";
+            // Under Mono the background workers of every window report to the first thread that ran
+            // windows: that is the tests' UI thread, whichever test runs first.
+            Ui.Do(() => true);
             Thread program = new Thread(() => typeof(SBMainForm).Assembly.EntryPoint.Invoke(null, new object[] { new[] { "url=http://127.0.0.1:5999/OES/" } }));
             program.SetApartmentState(ApartmentState.STA);
             program.IsBackground = true;
