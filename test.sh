@@ -9,10 +9,10 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 rm -rf test-results && mkdir -p test-results
 # The programs' registry settings go to a registry of the run's own.
 export MONO_REGISTRY_PATH="$PWD/test-results/registry"
-# One X display of the run's own for all test projects.
+# One X display of the run's own for all test projects, kept up between them (-noreset).
 for n in $(seq 90 140); do
   [ -e "/tmp/.X$n-lock" ] && continue
-  Xvfb ":$n" -screen 0 1366x768x24 -nolisten tcp >/dev/null 2>&1 &
+  Xvfb ":$n" -screen 0 1366x768x24 -nolisten tcp -noreset >/dev/null 2>&1 &
   xvfb=$!
   for i in $(seq 50); do [ -S "/tmp/.X11-unix/X$n" ] && break; sleep 0.1; done
   sleep 0.5; kill -0 $xvfb 2>/dev/null && break
