@@ -5,8 +5,6 @@ namespace CefSharp
 {
     public static class Cef
     {
-        public static bool IsInitialized { get; private set; }
-
         /// <summary>Starts the engine; like CEF, it creates the cache folder the settings name.</summary>
         public static bool Initialize(CefSettingsBase settings)
         {
@@ -14,13 +12,11 @@ namespace CefSharp
             {
                 Directory.CreateDirectory(settings.CachePath);
             }
-            IsInitialized = true;
             return true;
         }
 
         public static void Shutdown()
         {
-            IsInitialized = false;
         }
     }
 

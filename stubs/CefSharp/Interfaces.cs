@@ -120,12 +120,10 @@ namespace CefSharp
 
     public class DownloadItem
     {
-        public bool IsInProgress { get; set; }
         public bool IsComplete { get; set; }
         public bool IsCancelled { get; set; }
         public int PercentComplete { get; set; }
         public string SuggestedFileName { get; set; }
-        public string FullPath { get; set; }
         public string Url { get; set; }
     }
 
@@ -157,7 +155,6 @@ namespace CefSharp
     public interface IJavascriptObjectRepository
     {
         void Register(string name, object objectToBind, bool isAsync = false, BindingOptions options = null);
-        bool IsBound(string name);
     }
 
     public class AddressChangedEventArgs : EventArgs
@@ -176,13 +173,11 @@ namespace CefSharp
 
     public class LoadingStateChangedEventArgs : EventArgs
     {
-        public LoadingStateChangedEventArgs(IBrowser browser, bool canGoBack, bool canGoForward, bool isLoading)
+        public LoadingStateChangedEventArgs(IBrowser browser, bool isLoading)
         {
-            Browser = browser; CanGoBack = canGoBack; CanGoForward = canGoForward; IsLoading = isLoading;
+            Browser = browser; IsLoading = isLoading;
         }
         public IBrowser Browser { get; }
-        public bool CanGoBack { get; }
-        public bool CanGoForward { get; }
         public bool IsLoading { get; }
     }
 

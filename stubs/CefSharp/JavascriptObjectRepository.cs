@@ -15,11 +15,6 @@ namespace CefSharp
             objects[name] = objectToBind;
         }
 
-        public bool IsBound(string name)
-        {
-            return objects.ContainsKey(name);
-        }
-
         /// <summary>
         /// Calls a bound method as the page's script would, e.g. Call("js", "getCameraList") for
         /// js.getCameraList(): the method name is camel-cased as CefSharp binds it, and the

@@ -69,11 +69,13 @@ namespace ExamServer
             handlers["OES/examClient/uploadEvidence"] = request => { request.Query["file"] = Regex.Match(request.Body, "filename=\"([^\"]*)\"").Groups[1].Value; Record(request); return new byte[0]; };
         }
 
-        public void Start(int port)
+        /// <summary>Listens on the port (0: a free one) and returns the port.</summary>
+        public int Start(int port)
         {
             listener = new TcpListener(IPAddress.Loopback, port);
             listener.Start();
             new Thread(Listen) { IsBackground = true }.Start();
+            return ((IPEndPoint)listener.LocalEndpoint).Port;
         }
 
         public void Stop()

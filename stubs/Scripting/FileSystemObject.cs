@@ -19,8 +19,7 @@ namespace Scripting
         /// <summary>The last part of the path, whether or not it exists.</summary>
         public string GetFileName(string Path)
         {
-            string path = Native(Path).TrimEnd(System.IO.Path.DirectorySeparatorChar);
-            return path.Substring(path.LastIndexOf(System.IO.Path.DirectorySeparatorChar) + 1);
+            return System.IO.Path.GetFileName(Native(Path).TrimEnd(System.IO.Path.DirectorySeparatorChar));
         }
 
         /// <summary>Deletes a file; a read-only file only when Force is True.</summary>

@@ -16,7 +16,6 @@ namespace UpdaterDotNET
     {
         public bool IsUpdateAvailable { get; set; }
         public string CurrentVersion { get; set; }
-        public Version InstalledVersion { get; set; }
         public string DownloadURL { get; set; }
     }
 
@@ -45,7 +44,6 @@ namespace UpdaterDotNET
                     var url = xml.SelectSingleNode("//item/url")?.InnerText?.Trim();
                     args = new UpdateInfoEventArgs
                     {
-                        InstalledVersion = installed,
                         CurrentVersion = current,
                         DownloadURL = url == null ? null : new Uri(new Uri(baseUrl.TrimEnd('/') + "/"), url).ToString(),
                         IsUpdateAvailable = current != null && new Version(current) > installed

@@ -4,8 +4,6 @@ using System.Data;
 using System.Drawing;
 using System.IO;
 using System.Linq;
-using System.Net;
-using System.Net.Sockets;
 using System.Web.Script.Serialization;
 using System.Windows.Forms;
 using PracticalOESServiceLayer;
@@ -29,13 +27,8 @@ namespace Libraries.Tests
                 Directory.CreateDirectory(Path.GetDirectoryName(target));
                 File.Copy(file, target);
             }
-            var listener = new TcpListener(IPAddress.Loopback, 0);
-            listener.Start();
-            int port = ((IPEndPoint)listener.LocalEndpoint).Port;
-            listener.Stop();
             server = new ExamServer.Server(Path.Combine(Folder, "data"), Path.Combine(Folder, "record.txt"));
-            server.Start(port);
-            Url = "http://127.0.0.1:" + port + "/";
+            Url = "http://127.0.0.1:" + server.Start(0) + "/";
         }
 
         public Dictionary<string, string> LastRecord()

@@ -99,7 +99,7 @@ namespace CefSharp.WinForms
         private void Navigate(string url)
         {
             AddressChanged?.Invoke(this, new AddressChangedEventArgs(browser, url));
-            LoadingStateChanged?.Invoke(this, new LoadingStateChangedEventArgs(browser, false, false, true));
+            LoadingStateChanged?.Invoke(this, new LoadingStateChangedEventArgs(browser, true));
             StatusMessage?.Invoke(this, new StatusMessageEventArgs(browser, url));
             CanExecuteJavascriptInMainFrame = false;
             var request = new Request(url, "GET", (ulong)Interlocked.Increment(ref requestCount));
@@ -150,7 +150,7 @@ namespace CefSharp.WinForms
             }
             IsLoading = false;
             StatusMessage?.Invoke(this, new StatusMessageEventArgs(browser, ""));
-            LoadingStateChanged?.Invoke(this, new LoadingStateChangedEventArgs(browser, false, false, false));
+            LoadingStateChanged?.Invoke(this, new LoadingStateChangedEventArgs(browser, false));
         }
 
         /// <summary>Gets a document from disk or over HTTP, keeping the status of an error response.</summary>

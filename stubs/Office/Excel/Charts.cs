@@ -99,13 +99,6 @@ namespace Microsoft.Office.Interop.Excel
 
         [IndexerName("Item")]
         public Series this[object Index] => series[Convert.ToInt32(Index) - 1];
-
-        public Series NewSeries()
-        {
-            Series added = new Series();
-            series.Add(added);
-            return added;
-        }
     }
 
     public class Series

@@ -21,14 +21,6 @@ namespace Microsoft.Office.Interop.Excel
         public Shape this[object Index] =>
             Index is string name ? shapes.Find(s => s.Name == name) : shapes[Convert.ToInt32(Index) - 1];
 
-        /// <summary>Type: MsoAutoShapeType (1 rectangle, 9 oval, ...).</summary>
-        public Shape AddShape(int Type, float Left, float Top, float Width, float Height) => Add(MsoShapeType.msoAutoShape, "AutoShape");
-
-        public Shape AddTextbox(int Orientation, float Left, float Top, float Width, float Height) => Add(MsoShapeType.msoTextBox, "TextBox");
-
-        public Shape AddPicture(string Filename, MsoTriState LinkToFile, MsoTriState SaveWithDocument, float Left, float Top, float Width = -1, float Height = -1) =>
-            Add(MsoShapeType.msoPicture, "Picture");
-
         internal Shape Add(MsoShapeType type, string name)
         {
             Shape shape = new Shape(type, name + " " + ++added);

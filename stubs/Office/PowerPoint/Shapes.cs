@@ -36,18 +36,7 @@ namespace Microsoft.Office.Interop.PowerPoint
         /// <summary>The slide's title placeholder.</summary>
         public Shape Title => shapes.Find(s => s.IsTitle) ?? throw new COMException("Shapes.Title : Invalid request. This slide has no title.");
 
-        /// <summary>Type: MsoAutoShapeType (1 rectangle, 9 oval, ...).</summary>
-        public Shape AddShape(int Type, float Left, float Top, float Width, float Height)
-        {
-            Shape shape = Add(MsoShapeType.msoAutoShape, "AutoShape");
-            shape.AutoShapeType = Type;
-            return shape;
-        }
-
         public Shape AddTextbox(int Orientation, float Left, float Top, float Width, float Height) => Add(MsoShapeType.msoTextBox, "TextBox");
-
-        public Shape AddPicture(string FileName, MsoTriState LinkToFile, MsoTriState SaveWithDocument, float Left, float Top, float Width = -1, float Height = -1) =>
-            Add(MsoShapeType.msoPicture, "Picture");
 
         /// <summary>Puts the title placeholder (back) on the slide.</summary>
         public Shape AddTitle()

@@ -114,19 +114,10 @@ namespace Microsoft.Office.Interop.PowerPoint
 
         [IndexerName("Item")]
         public Comment this[int Index] => comments[Index - 1];
-
-        public Comment Add(float Left, float Top, string Author, string AuthorInitials, string Text)
-        {
-            Comment comment = new Comment { Author = Author, AuthorInitials = AuthorInitials, Text = Text };
-            comments.Add(comment);
-            return comment;
-        }
     }
 
     public class Comment
     {
-        public string Author { get; set; }
-        public string AuthorInitials { get; set; }
         public string Text { get; set; }
     }
 }
