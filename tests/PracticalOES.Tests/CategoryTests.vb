@@ -1,7 +1,4 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Runtime.ExceptionServices
-Imports System.Threading
 Imports System.Windows.Forms
 Imports AxShockwaveFlashObjects
 Imports Microsoft.Office.Interop
@@ -123,52 +120,25 @@ Public Class CategoryTests
     Private Function RunItem(item As Integer, task As Action, button As String) As JObject
         Dim savedBefore = server.Records().Length
         ExamClientStandIn.Returned = Nothing
-        Dim failure As ExceptionDispatchInfo = Nothing
-        Dim ui As New Thread(Sub()
-                                 Try
-                                     Dim examClient As New Form With {.Width = 1024, .Height = 700}
-                                     examClient.Show()
-                                     Dim list As New Dictionary(Of String, Object) From {
-                                         {"ceid", "771188738"}, {"iid", item}, {"ciaid", item - 344000 + 4950}, {"eid", "14"}, {"cid", "132"},
-                                         {"uid", "candidate.b76__1"}, {"OESUrl", server.Url}, {"marksPerItem", "1"}, {"negMarksPerItem", "0"},
-                                         {"lname", "English"}, {"lid", "ec0f0fd4-dbe6-446b-be59-a6edea276479"}, {"ilid", item - 344000 + 366880},
-                                         {"openingfrm", examClient}, {"AppInfo", ExamClientStandIn.AppInfo}}
-                                     Dim start As New ApplicationStart(list)
-                                     ' The bar prepares the task when it is first shown; that has run once the messages are handled.
-                                     Application.DoEvents()
-                                     Dim bar = Application.OpenForms.OfType(Of frmPerformPractical)().Last()
-                                     task()
-                                     Dim label = bar.Controls.Find(button, True)(0)
-                                     GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
-                                     Assert.True(WaitFor(Function() ExamClientStandIn.Returned IsNot Nothing))
-                                     Assert.True(bar.IsDisposed)
-                                     examClient.Dispose()
-                                 Catch ex As Exception
-                                     failure = ExceptionDispatchInfo.Capture(ex)
-                                 End Try
-                             End Sub) With {.IsBackground = True}
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.Start()
-        Assert.True(ui.Join(TimeSpan.FromMinutes(1)), "The practical's thread was still busy after a minute.")
-        failure?.Throw()
+        RunOnUiThread(Sub()
+                          Dim examClient As New Form With {.Width = 1024, .Height = 700}
+                          examClient.Show()
+                          Dim list As New Dictionary(Of String, Object) From {
+                              {"ceid", "771188738"}, {"iid", item}, {"ciaid", item - 344000 + 4950}, {"eid", "14"}, {"cid", "132"},
+                              {"uid", "candidate.b76__1"}, {"OESUrl", server.Url}, {"marksPerItem", "1"}, {"negMarksPerItem", "0"},
+                              {"lname", "English"}, {"lid", "ec0f0fd4-dbe6-446b-be59-a6edea276479"}, {"ilid", item - 344000 + 366880},
+                              {"openingfrm", examClient}, {"AppInfo", ExamClientStandIn.AppInfo}}
+                          Dim start As New ApplicationStart(list)
+                          ' The bar prepares the task when it is first shown; that has run once the messages are handled.
+                          Application.DoEvents()
+                          Dim bar = Application.OpenForms.OfType(Of frmPerformPractical)().Last()
+                          task()
+                          Click(bar, button)
+                          Assert.True(WaitFor(Function() ExamClientStandIn.Returned IsNot Nothing))
+                          Assert.True(bar.IsDisposed)
+                          examClient.Dispose()
+                      End Sub)
         Dim saved = server.Records()
         Return If(saved.Length > savedBefore, JObject.Parse(saved.Last()), Nothing)
-    End Function
-
-    ''' <summary>A session value of the practical (modDeclarations), such as the Office application it opened.</summary>
-    Private Shared Function Session(name As String) As Object
-        Return GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(name).GetValue(Nothing)
-    End Function
-
-    ''' <summary>
-    ''' Runs this thread's messages until the condition holds, for at most 30 seconds.
-    ''' </summary>
-    Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
-        Dim waited = Stopwatch.StartNew()
-        While Not condition() AndAlso waited.Elapsed < TimeSpan.FromSeconds(30)
-            Application.DoEvents()
-            Thread.Sleep(20)
-        End While
-        Return condition()
     End Function
 End Class

@@ -1,7 +1,4 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Runtime.ExceptionServices
-Imports System.Threading
 Imports System.Windows.Forms
 Imports Microsoft.Office.Interop
 Imports Xunit
@@ -88,68 +85,33 @@ Public Class GuidedPracticeTests
     ''' </summary>
     Private Function Practise(caseStudy As String, practiceType As String, candidate As Action(Of use_frmPerformPractical, Form)) As String
         ExamClientStandIn.Returned = Nothing
-        Dim failure As ExceptionDispatchInfo = Nothing
-        Dim ui As New Thread(Sub()
-                                 Try
-                                     Dim files = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Files")
-                                     Directory.CreateDirectory(Path.Combine(files, "xmlFiles"))
-                                     Dim encrypted = Path.Combine(files, "xmlFiles", If(practiceType = "diy", "DIY_", "") & caseStudy & ".xml")
-                                     Assert.True(New PracticalOESServiceLayer.PracticalOESServices(False).encryptFile(Path.Combine(files, "xmlFiles-plain", caseStudy & ".xml"), encrypted, Session("salt")))
-                                     If Directory.Exists(Portfolio) Then Directory.Delete(Portfolio, True)
-                                     Directory.CreateDirectory(Portfolio)
-                                     For Each value In New Dictionary(Of String, Object) From {
-                                         {"practicalType", practiceType}, {"csFileName", caseStudy}, {"eraReturnUrl", EraReturnUrl},
-                                         {"r_parametrs", Parameters}, {"r_laggrID", "laggrid=12"}, {"destFilePath", Portfolio},
-                                         {"finalansStatus", False}, {"clicked", False}}
-                                         GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(value.Key).SetValue(Nothing, value.Value)
-                                     Next
-                                     Dim host As New Form With {.Width = 1024, .Height = 700}
-                                     host.Show()
-                                     ApplicationCloser.Instance.OpeningForm = host
-                                     ApplicationCloser.Instance.AppInfo = ExamClientStandIn.AppInfo
-                                     Dim openingForm As Object = host
-                                     Dim start As New ApplicationStart(openingForm)
-                                     Application.DoEvents()
-                                     Dim bar = Application.OpenForms.OfType(Of use_frmPerformPractical)().Last()
-                                     candidate(bar, Application.OpenForms.Cast(Of Form)().Last(Function(f) TypeOf f Is use_frmPRQuestionFooter OrElse TypeOf f Is use_freeFormQuestionFooter))
-                                     If Not bar.IsDisposed Then bar.lblExit_Click(Nothing, EventArgs.Empty)
-                                     Assert.True(WaitFor(Function() ExamClientStandIn.Returned IsNot Nothing))
-                                     Assert.Same(host, ExamClientStandIn.Returned(0))
-                                     host.Dispose()
-                                 Catch ex As Exception
-                                     failure = ExceptionDispatchInfo.Capture(ex)
-                                 End Try
-                             End Sub) With {.IsBackground = True}
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.Start()
-        Assert.True(ui.Join(TimeSpan.FromMinutes(2)), "The practical's thread was still busy after two minutes.")
-        failure?.Throw()
+        RunOnUiThread(Sub()
+                          Dim files = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Files")
+                          Directory.CreateDirectory(Path.Combine(files, "xmlFiles"))
+                          Dim encrypted = Path.Combine(files, "xmlFiles", If(practiceType = "diy", "DIY_", "") & caseStudy & ".xml")
+                          Assert.True(New PracticalOESServiceLayer.PracticalOESServices(False).encryptFile(Path.Combine(files, "xmlFiles-plain", caseStudy & ".xml"), encrypted, Session("salt")))
+                          If Directory.Exists(Portfolio) Then Directory.Delete(Portfolio, True)
+                          Directory.CreateDirectory(Portfolio)
+                          For Each value In New Dictionary(Of String, Object) From {
+                              {"practicalType", practiceType}, {"csFileName", caseStudy}, {"eraReturnUrl", EraReturnUrl},
+                              {"r_parametrs", Parameters}, {"r_laggrID", "laggrid=12"}, {"destFilePath", Portfolio},
+                              {"finalansStatus", False}, {"clicked", False}}
+                              GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(value.Key).SetValue(Nothing, value.Value)
+                          Next
+                          Dim host As New Form With {.Width = 1024, .Height = 700}
+                          host.Show()
+                          ApplicationCloser.Instance.OpeningForm = host
+                          ApplicationCloser.Instance.AppInfo = ExamClientStandIn.AppInfo
+                          Dim openingForm As Object = host
+                          Dim start As New ApplicationStart(openingForm)
+                          Application.DoEvents()
+                          Dim bar = Application.OpenForms.OfType(Of use_frmPerformPractical)().Last()
+                          candidate(bar, Application.OpenForms.Cast(Of Form)().Last(Function(f) TypeOf f Is use_frmPRQuestionFooter OrElse TypeOf f Is use_freeFormQuestionFooter))
+                          If Not bar.IsDisposed Then bar.lblExit_Click(Nothing, EventArgs.Empty)
+                          Assert.True(WaitFor(Function() ExamClientStandIn.Returned IsNot Nothing))
+                          Assert.Same(host, ExamClientStandIn.Returned(0))
+                          host.Dispose()
+                      End Sub, 2)
         Return ExamClientStandIn.Returned(3)
-    End Function
-
-    Private Shared Function Find(form As Form, name As String) As Control
-        Return form.Controls.Find(name, True).Single()
-    End Function
-
-    ''' <summary>A click on a control of a form, as the candidate's.</summary>
-    Private Shared Sub Click(form As Form, name As String)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Find(form, name), {EventArgs.Empty})
-    End Sub
-
-    ''' <summary>A session value of the practical (modDeclarations).</summary>
-    Private Shared Function Session(name As String) As Object
-        Return GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-    End Function
-
-    ''' <summary>
-    ''' Runs this thread's messages until the condition holds, for at most the given seconds.
-    ''' </summary>
-    Private Shared Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
-        Dim waited = Stopwatch.StartNew()
-        While Not condition() AndAlso waited.Elapsed < TimeSpan.FromSeconds(seconds)
-            Application.DoEvents()
-            Thread.Sleep(20)
-        End While
-        Return condition()
     End Function
 End Class

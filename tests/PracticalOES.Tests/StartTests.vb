@@ -1,6 +1,5 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
+Imports System.Reflection
 Imports System.Runtime.ExceptionServices
 Imports System.Threading
 Imports System.Windows.Forms
@@ -17,13 +16,8 @@ Public Class ExamServerFixture
     Private ReadOnly server As ExamServer.Server
 
     Public Sub New()
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
-        listener.Stop()
-        Url = "http://127.0.0.1:" & port & "/"
         server = New ExamServer.Server(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data"), recordFile)
-        server.Start(port)
+        Url = "http://127.0.0.1:" & server.Start(0) & "/"
     End Sub
 
     ''' <summary>The requests the server has recorded so far (saved answers), one JSON line each.</summary>
@@ -128,12 +122,22 @@ Public Class StartTests
         main.Dispose()
     End Sub
 
+    Private Shared Function FooterQuestion() As String
+        Dim footer = Application.OpenForms.OfType(Of frmPRQuestionFooter)().FirstOrDefault()
+        Return If(footer Is Nothing, Nothing, footer.Controls.Find("rtxtQuestion", True)(0).Text)
+    End Function
+End Class
+
+''' <summary>
+''' What the tests do on the practical's own UI thread.
+''' </summary>
+Public Module UiThread
     ''' <summary>
     ''' Runs a test on a thread of its own, which pumps its messages like the program's UI thread,
-    ''' and waits at most a minute for it: an error message box of the practical then fails the
-    ''' test instead of stopping the run.
+    ''' and waits at most the given minutes for it: an error message box of the practical then fails
+    ''' the test instead of stopping the run.
     ''' </summary>
-    Private Shared Sub RunOnUiThread(test As Action)
+    Public Sub RunOnUiThread(test As Action, Optional minutes As Integer = 1)
         Dim failure As ExceptionDispatchInfo = Nothing
         Dim ui As New Thread(Sub()
                                  Try
@@ -145,19 +149,14 @@ Public Class StartTests
         ui.IsBackground = True
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        Assert.True(ui.Join(TimeSpan.FromMinutes(1)), "The practical's thread was still busy after a minute.")
+        Assert.True(ui.Join(TimeSpan.FromMinutes(minutes)), "The practical's thread was still busy after " & minutes & " minute(s).")
         If failure IsNot Nothing Then failure.Throw()
     End Sub
-
-    Private Shared Function FooterQuestion() As String
-        Dim footer = Application.OpenForms.OfType(Of frmPRQuestionFooter)().FirstOrDefault()
-        Return If(footer Is Nothing, Nothing, footer.Controls.Find("rtxtQuestion", True)(0).Text)
-    End Function
 
     ''' <summary>
     ''' Runs this thread's messages until the condition holds, for at most 30 seconds.
     ''' </summary>
-    Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
+    Public Function WaitFor(condition As Func(Of Boolean)) As Boolean
         Dim waited = Stopwatch.StartNew()
         While Not condition() AndAlso waited.Elapsed < TimeSpan.FromSeconds(30)
             Application.DoEvents()
@@ -165,4 +164,18 @@ Public Class StartTests
         End While
         Return condition()
     End Function
-End Class
+
+    Public Function Find(form As Form, name As String) As Control
+        Return form.Controls.Find(name, True).Single()
+    End Function
+
+    ''' <summary>A click on a control of a form, as the candidate's.</summary>
+    Public Sub Click(form As Form, name As String)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Find(form, name), {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A session value of the practical (modDeclarations), such as the Office application it opened.</summary>
+    Public Function Session(name As String) As Object
+        Return GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+    End Function
+End Module

@@ -404,12 +404,9 @@ namespace SecureBrowser.Tests
             clsGetSettings.isWaterMarkRequired = "true";
             // The loading window of the update check belongs to the tests' UI thread, not to this one.
             clsGetSettings.isUpdaterRequired = "false";
-            Thread program = new Thread(() => typeof(SBMainForm).Assembly.EntryPoint.Invoke(null, new object[] { new[] { "url=" + server.Url + "OES/" } }));
-            program.SetApartmentState(ApartmentState.STA);
-            program.IsBackground = true;
+            Thread program = Ui.Run(server.Url + "OES/");
             try
             {
-                program.Start();
                 main = Ui.Wait(() => Global.Instance.mainForm is SBMainForm form && form.Visible && form.webView?.IsBrowserInitialized == true ? form : null);
                 List<WatermarkForFullExamSystem> marks = Application.OpenForms.OfType<WatermarkForFullExamSystem>().ToList();
                 Assert.Equal(Screen.AllScreens.Length, marks.Count);

@@ -37,10 +37,8 @@ namespace SecureBrowser.Tests
                 Directory.CreateDirectory(Path.GetDirectoryName(target));
                 File.Copy(file, target);
             }
-            int port = FreePort();
             server = new ExamServer.Server(Path.Combine(Folder, "data"), Path.Combine(Folder, "record.txt"));
-            server.Start(port);
-            Url = "http://127.0.0.1:" + port + "/";
+            Url = "http://127.0.0.1:" + server.Start(0) + "/";
             WebRequest.DefaultWebProxy = new WebProxy(Url);
             // Mono's Image.FromFile does not read the "\" in the program's image paths as a folder
             // separator, so each image is also reachable under that literal name.
@@ -99,6 +97,16 @@ namespace SecureBrowser.Tests
         }
 
         public static void Post(Action action) => thread.BeginInvoke(action);
+
+        // The program, started with the "url" argument on a thread of its own.
+        public static Thread Run(string url)
+        {
+            Thread program = new Thread(() => typeof(SBMainForm).Assembly.EntryPoint.Invoke(null, new object[] { new[] { "url=" + url } }));
+            program.SetApartmentState(ApartmentState.STA);
+            program.IsBackground = true;
+            program.Start();
+            return program;
+        }
 
         // Mono tells the UI thread from other threads only after a form's Load, Windows from the
         // making of its window on; forms whose Load hands work to other threads (the update checks)

@@ -1,7 +1,6 @@
 using Microsoft.Win32;
 using Secure_Browser_CS_Version;
 using System;
-using System.Diagnostics;
 using System.Threading;
 using System.Windows.Forms;
 using Xunit;
@@ -20,22 +19,8 @@ namespace SecureBrowser.Tests
             // Under Mono the background workers of every window report to the first thread that ran
             // windows: that is the tests' UI thread, whichever test runs first.
             Ui.Do(() => true);
-            Thread program = new Thread(() => typeof(SBMainForm).Assembly.EntryPoint.Invoke(null, new object[] { new[] { "url=http://127.0.0.1:5999/OES/" } }));
-            program.SetApartmentState(ApartmentState.STA);
-            program.IsBackground = true;
-            program.Start();
-
-            SBMainForm mainForm = null;
-            Stopwatch waited = Stopwatch.StartNew();
-            while (waited.Elapsed < TimeSpan.FromSeconds(60))
-            {
-                mainForm = Global.Instance.mainForm;
-                if (mainForm != null && mainForm.Visible && mainForm.webView != null && mainForm.webView.IsBrowserInitialized && !mainForm.webView.IsLoading)
-                {
-                    break;
-                }
-                Thread.Sleep(200);
-            }
+            Thread program = Ui.Run("http://127.0.0.1:5999/OES/");
+            SBMainForm mainForm = Ui.Wait(() => Global.Instance.mainForm is SBMainForm form && form.Visible && form.webView != null && form.webView.IsBrowserInitialized && !form.webView.IsLoading ? form : null);
 
             Assert.NotNull(mainForm);
             Assert.True(mainForm.Visible);
