@@ -157,13 +157,13 @@ Public Class use_frmSuccess
     Private Sub use_frmSuccess_Move(sender As Object, e As EventArgs) Handles Me.Move
         Try
             ' Once the form is fully above the screen top, it shows the click prompt, stops rising
-            ' and closes.
+            ' and closes after the move that raised this event is over.
             If Me.Bottom < 0 Then
                 clickhere.Show()
                 Me.Timer1.Enabled = False
                 Me.Timer1.Stop()
                 AxWindowsMediaPlayer1.Dispose()
-                Close()
+                BeginInvoke(New MethodInvoker(AddressOf Close))
             End If
         Catch ex As Exception
             use_objLog.WriteToErrorLog("Problem in Form Success move. :- " & Environment.NewLine & ex.Message, ex.StackTrace, "ERROR")

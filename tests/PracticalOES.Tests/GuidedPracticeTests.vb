@@ -38,10 +38,9 @@ Public Class GuidedPracticeTests
                                                  Assert.Equal(Portfolio & "diy_DataEntryOperator_OfficeBasics_7_cs_word.docx", Session("interop_MSWord").ActiveDocument.FullName)
                                                  DoStep("cs_word", 1)
                                                  Click(footer, "btnNext")
-                                                 ' Next is free again once the success pop-up closes. It closes itself from
-                                                 ' its Move event when it has risen off the screen, which Mono's X11 driver
-                                                 ' cannot take (README), so here it is closed as the footer closes it.
-                                                 Application.OpenForms.OfType(Of use_frmSuccess)().Single().Button1_Click("Exit", EventArgs.Empty)
+                                                 ' Next is free again once the success pop-up has risen off the screen and
+                                                 ' closed itself.
+                                                 Assert.True(WaitFor(Function() Not Application.OpenForms.OfType(Of use_frmSuccess)().Any()))
                                                  Assert.False(Session("clicked"))
                                                  DoStep("cs_word", 2)
                                                  Click(footer, "btnNext")
