@@ -21,7 +21,9 @@ namespace Secure_Browser_CS_Version
         protected override IResourceHandler GetResourceHandler(IWebBrowser chromiumWebBrowser, IBrowser browser, IFrame frame, IRequest request)
         {
             string path = Uri.UnescapeDataString(relativePath.Split('?')[0]).TrimStart('/', '\\');
-            return ResourceHandler.FromFilePath(Path.Combine(clsApplicationSettings.GetApplicationPath(), "mosbFolder", path));
+            string folder = Path.GetFullPath(Path.Combine(clsApplicationSettings.GetApplicationPath(), "mosbFolder")), file = Path.GetFullPath(Path.Combine(folder, path));
+            // A path that leads out of mosbFolder is not answered from disk: the request goes on as usual.
+            return file.StartsWith(folder + Path.DirectorySeparatorChar) ? ResourceHandler.FromFilePath(file) : null;
         }
     }
 }

@@ -456,6 +456,21 @@ namespace Secure_Browser_CS_Version
             });
         }
 
+        public void startPracticalTest(string url)
+        {
+            Uri uri = new Uri(url);
+            Dictionary<string, object> list = new Dictionary<string, object>();
+            foreach (var x in uri.Query.Replace("?", "").Split('&'))
+            {
+                list.Add(x.Split('=')[0], x.Split('=')[1]);
+            }
+            list.Add("OESUrl", ApplicationConfiguration.Instance.getConfigSetting<string>(ApplicationConfiguration.ConfigKey.OESURL));
+
+            Global.Instance.mainForm.InvokeOnUiThreadIfRequired(() => {
+                Global.Instance.mainForm.openPracticalTest(list);
+            });
+        }
+
         public void setWaterMarkUserName(string user)
         {
             if (Program.WatermarkForms != null && Convert.ToBoolean(isWaterMarkRequired))

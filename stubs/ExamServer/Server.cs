@@ -50,6 +50,11 @@ namespace ExamServer
             handlers["practical/getERATracPracticalAnswerJSON"] = request => ItemFile(request, "getERATracPracticalAnswerJSON");
             handlers["practical/savecandidateAnswer"] = SaveCandidateAnswer;
             handlers["resources/WebFiles/images/"] = request => DataFile("images", Path.GetFileName(request.Path));
+            // The secure browser hands the practical its own exam-server address, which ends in OES/.
+            foreach (string key in handlers.Keys.ToList())
+            {
+                handlers["OES/" + key] = handlers[key];
+            }
             handlers["ERA/"] = request => { Record(request); return new byte[0]; };
             // The secure browser's start: the system check's speed file, time and update information
             // (data/update.xml), the venue the server at the requested host is registered to, or the

@@ -279,13 +279,10 @@ namespace SecureBrowser.Tests
         public void PracticalOpensInPlaceOfTheBrowserAndHandsItsAnswerAndEvidenceToThePage()
         {
             Start();
-            // The values the exam page gives for item 343992 of the exam-server stand-in.
-            Func<Dictionary<string, object>> item = () => new Dictionary<string, object> {
-                { "ceid", "771188738" }, { "iid", "343992" }, { "ciaid", "4944" }, { "eid", "14" }, { "cid", "132" },
-                { "uid", "candidate.b76__1" }, { "OESUrl", server.Url }, { "marksPerItem", "1" }, { "negMarksPerItem", "0" },
-                { "lname", "English" }, { "lid", "ec0f0fd4-dbe6-446b-be59-a6edea276479" }, { "sessionId", "session-1" },
-                { "csrfToken", "token-1" }, { "ilid", "366871" } };
-            Ui.Do(() => { main.openPracticalTest(item()); return true; });
+            // The page opens item 343992 of the exam-server stand-in with its values in the address.
+            string item = server.Url + "OES/practicalTest?ceid=771188738&iid=343992&ciaid=4944&eid=14&cid=132&uid=candidate.b76__1"
+                + "&marksPerItem=1&negMarksPerItem=0&lname=English&lid=ec0f0fd4-dbe6-446b-be59-a6edea276479&sessionId=session-1&csrfToken=token-1&ilid=366871";
+            Js("startPracticalTest", item);
             Form bar = PracticalBar();
             Assert.False(Ui.Do(() => main.Visible || Part<Panel>("wb").Visible));
             Assert.True(ThirdPartyAppHandler.isThirdPartyAppOpen);
@@ -295,11 +292,11 @@ namespace SecureBrowser.Tests
             Assert.Contains("captureEvidenceOfPractical('Save','343992')", main.webView.ExecutedScripts);
             Assert.StartsWith("savePRTQuestionAnswerandNext('", main.webView.ExecutedScripts.Last());
             Assert.EndsWith("', 343992,'True')", main.webView.ExecutedScripts.Last());
-            Assert.Contains("\"path\":\"practical/savecandidateAnswer\"", File.ReadAllText(Path.Combine(server.Folder, "record.txt")));
+            Assert.Contains("\"path\":\"OES/practical/savecandidateAnswer\"", File.ReadAllText(Path.Combine(server.Folder, "record.txt")));
             Assert.False(ThirdPartyAppHandler.isThirdPartyAppOpen);
 
             // The page closes a practical that is still open: the item is loaded again.
-            Ui.Do(() => { main.openPracticalTest(item()); return true; });
+            Js("startPracticalTest", item);
             bar = PracticalBar();
             Js("forceCloseApp");
             Ui.Wait(() => main.Visible && bar.IsDisposed);
@@ -359,6 +356,11 @@ namespace SecureBrowser.Tests
                 Ui.Do(() => { main.webView.Load(server.Url + "OES/mosbFolder/instructions.html"); return true; });
                 Loaded();
                 Assert.Equal("instructions", main.webView.EvaluateScriptAsync("document.getElementById('hdnPage').value").Result.Result);
+                // A file beside the folder is not served from disk.
+                File.WriteAllText(Path.Combine(folder, "..", "outside.html"), "<input id=\"hdnPage\" value=\"outside\">");
+                Ui.Do(() => { main.webView.Load(server.Url + "OES/mosbFolder/..%2Foutside.html"); return true; });
+                Loaded();
+                Assert.NotEqual("outside", main.webView.EvaluateScriptAsync("document.getElementById('hdnPage').value").Result.Result);
 
                 bool noJavascriptAccess = false;
                 Assert.True(main.webView.LifeSpanHandler.OnBeforePopup(main.webView, main.webView.GetBrowser(), main.webView.GetMainFrame(), server.Url + "OES/help", "_blank", WindowOpenDisposition.NewPopup, true, null, null, null, ref noJavascriptAccess, out IWebBrowser popup));
@@ -368,6 +370,7 @@ namespace SecureBrowser.Tests
             finally
             {
                 Directory.Delete(folder, true);
+                File.Delete(Path.Combine(folder, "..", "outside.html"));
             }
         }
 
