@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using System.Windows.Forms;
 
 namespace Secure_Browser_CS_Version
@@ -12,6 +13,8 @@ namespace Secure_Browser_CS_Version
         public WizardMainForm()
         {
             InitializeComponent();
+            // The steps are shown in pnlChild: the MDI client area would lie over them.
+            Controls.OfType<MdiClient>().Single().Visible = false;
         }
 
         private void WizardMainForm_Load(object sender, EventArgs e)

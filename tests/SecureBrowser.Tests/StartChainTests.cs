@@ -3,6 +3,7 @@ using Microsoft.Win32;
 using Secure_Browser_CS_Version;
 using System;
 using System.Collections.Generic;
+using System.Diagnostics;
 using System.Drawing;
 using System.IO;
 using System.Linq;
@@ -149,6 +150,22 @@ namespace SecureBrowser.Tests
 
         public static void Type(Control control, string text) => Do(() => control.Text = text);
 
+        // Pointer and keys given through the X server, which hands them to the window shown at
+        // that place, as the user's mouse and keyboard do.
+        public static void X(params object[] actions)
+        {
+            using (Process xdotool = Process.Start(new ProcessStartInfo("xdotool", string.Join(" ", actions)) { UseShellExecute = false }))
+                xdotool.WaitForExit();
+        }
+
+        public static Point Centre(Control control) => Do(() => control.PointToScreen(new Point(control.Width / 2, control.Height / 2)));
+
+        public static void Press(Control control)
+        {
+            Point centre = Centre(control);
+            X("mousemove", centre.X, centre.Y, "click", 1);
+        }
+
         // The browser inside the panel once it has read its page.
         public static ChromiumWebBrowser Page(Control panel) => Wait(() => panel.Controls.OfType<ChromiumWebBrowser>().FirstOrDefault(page => page.CanExecuteJavascriptInMainFrame));
     }
@@ -276,7 +293,8 @@ namespace SecureBrowser.Tests
             Assert.False(rows["Date and Time"]);
         }
 
-        // Wizard: Mono fails the OS row, so the wizard is started here from its own window.
+        // Wizard: Mono fails the OS row, so the wizard is started here from its own window. Each
+        // step is clicked, typed and dragged on the screen.
 
         [Fact]
         public void WizardStepsFailUntilDoneAndFinishOpensTheBrowser()
@@ -291,64 +309,69 @@ namespace SecureBrowser.Tests
             Assert.False(Ui.Do(() => proceed.Enabled));
             page.SetElementValue("hdnChecked", "true");
             Ui.Wait(() => proceed.Enabled);
-            Ui.Click(proceed);
+            Ui.Press(proceed);
 
             WizardWebcamForm webcam = Ui.Open<WizardWebcamForm>();
             Button start = Ui.Get<Button>(webcam, "btnStartCamera"), yes = Ui.Get<Button>(webcam, "btnYesCam"), no = Ui.Get<Button>(webcam, "btnNoCam");
             Ui.Wait(() => start.Enabled);
-            Ui.Click(start);
+            Ui.Press(start);
             page = Ui.Page(Ui.Get<Panel>(webcam, "pnlweb"));
             Thread.Sleep(1500);
             Assert.False(Ui.Do(() => yes.Enabled));
             page.SetElementValue("facecount", "1");
             Ui.Wait(() => no.Enabled);
-            Ui.Click(no);
+            Ui.Press(no);
             Label error = Ui.Get<Label>(webcam, "lblErroMsg");
             Assert.Equal("Please check the Webcam or contact the System Administrator.", Ui.Wait(() => error.Visible ? error.Text : null));
-            Ui.Wait(() => start.Enabled);
-            Ui.Click(start);
+            Ui.Wait(() => start.Enabled && start.Visible);
+            Ui.Press(start);
             Ui.Page(Ui.Get<Panel>(webcam, "pnlweb")).SetElementValue("facecount", "1");
             Ui.Wait(() => yes.Enabled);
-            Ui.Click(yes);
+            Ui.Press(yes);
 
             WizardMicrophoneForm microphone = Ui.Open<WizardMicrophoneForm>();
             Button startStop = Ui.Get<Button>(microphone, "btnStartMic"), next = Ui.Get<Button>(microphone, "btnNext");
             Panel micPanel = Ui.Get<Panel>(microphone, "pnlMic");
-            Ui.Click(startStop);
+            Ui.Press(startStop);
             Ui.Page(micPanel);
-            Ui.Click(startStop);
+            Ui.Press(startStop);
             error = Ui.Get<Label>(microphone, "lblErroMsg");
             Assert.Equal("Please check the Microphone or contact the System Administrator.", Ui.Wait(() => error.Visible ? error.Text : null));
             Assert.False(Ui.Do(() => next.Enabled));
-            Ui.Click(startStop);
+            Ui.Press(startStop);
             Ui.Page(micPanel).SetElementValue("frequencyBinCount", "1024");
-            Ui.Click(startStop);
+            Ui.Press(startStop);
             Ui.Wait(() => next.Enabled);
-            Ui.Click(next);
+            Ui.Press(next);
 
             WizardKeyboardForm keyboard = Ui.Open<WizardKeyboardForm>();
-            Ui.Raise(keyboard, "KeyPress", new KeyPressEventArgs('1'));
+            Label letter = Ui.Get<Label>(keyboard, "lblSubText");
+            Ui.X("type", "1");
             error = Ui.Get<Label>(keyboard, "lblErroMsg");
-            Assert.Equal("Please check the Keyboard or contact the System Administrator.", Ui.Wait(() => error.Text != "" ? error.Text : null));
+            Assert.Equal("Please check the Keyboard or contact the System Administrator.", Ui.Wait(() => error.Visible ? error.Text : null));
             next = Ui.Get<Button>(keyboard, "btnNext");
             for (int key = 0; key < Convert.ToInt32(clsGetSettings.keyboardRandomCount); key++)
-                Ui.Raise(keyboard, "KeyPress", new KeyPressEventArgs(Ui.Do(() => Ui.Get<Label>(keyboard, "lblSubText").Text[0])));
+            {
+                string shown = Ui.Do(() => letter.Text);
+                Ui.X("type", shown);
+                Ui.Wait(() => letter.Text != shown || next.Enabled);
+            }
             Ui.Wait(() => next.Enabled);
-            Ui.Click(next);
+            Ui.Press(next);
 
             WizardMouseForm mouse = Ui.Open<WizardMouseForm>();
             PictureBox ball = Ui.Get<PictureBox>(mouse, "picDrag"), box = Ui.Get<PictureBox>(mouse, "picDrop");
             Button finish = Ui.Get<Button>(mouse, "btnFinish");
-            Ui.Raise(ball, "MouseDown", new MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0));
-            Ui.Raise(ball, "MouseUp", new MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0));
+            Point from = Ui.Centre(ball), to = Ui.Centre(box);
+            Ui.X("mousemove", from.X, from.Y, "mousedown", 1, "mouseup", 1);
             error = Ui.Get<Label>(mouse, "lblErroMsg");
             Assert.Equal("Please check the Mouse or contact the System Administrator.", Ui.Wait(() => error.Visible ? error.Text : null));
-            Size move = Ui.Do(() => new Size(box.Left + box.Width / 2 - ball.Left - ball.Width / 2, box.Top + box.Height / 2 - ball.Top - ball.Height / 2));
-            Ui.Raise(ball, "MouseDown", new MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0));
-            Ui.Raise(ball, "MouseMove", new MouseEventArgs(MouseButtons.Left, 1, 10 + move.Width, 10 + move.Height, 0));
-            Ui.Raise(ball, "MouseUp", new MouseEventArgs(MouseButtons.Left, 1, 10 + move.Width, 10 + move.Height, 0));
+            Ui.X("mousedown", 1);
+            for (int step = 1; step <= 5; step++)
+                Ui.X("sleep", 0.3, "mousemove", from.X + (to.X - from.X) * step / 5, from.Y + (to.Y - from.Y) * step / 5);
+            Ui.X("sleep", 0.3, "mouseup", 1);
             Ui.Wait(() => finish.Enabled);
-            Ui.Click(finish);
+            Ui.Press(finish);
 
             Assert.Equal(server.Url + "OES/login/eventSelection", Ui.Wait(() => Global.Instance.mainForm?.webView?.Address));
             Assert.False(Ui.Do(() => Application.OpenForms.OfType<WizardMainForm>().Single().Visible));
