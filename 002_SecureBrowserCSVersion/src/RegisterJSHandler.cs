@@ -443,13 +443,7 @@ namespace Secure_Browser_CS_Version
         }
         public void startTypeingTest(string url)
         {
-            Uri uri = new Uri(url);
-            Dictionary<string, object> list = new Dictionary<string, object>();
-            foreach (var x in uri.Query.Replace("?", "").Split('&'))
-            {
-                list.Add(x.Split('=')[0], x.Split('=')[1]);
-            }
-            list.Add("OESUrl", ApplicationConfiguration.Instance.getConfigSetting<string>(ApplicationConfiguration.ConfigKey.OESURL));
+            Dictionary<string, object> list = testValues(url);
 
             Global.Instance.mainForm.InvokeOnUiThreadIfRequired(() => {
                 Global.Instance.mainForm.openTypingTest(list);
@@ -458,6 +452,19 @@ namespace Secure_Browser_CS_Version
 
         public void startPracticalTest(string url)
         {
+            Dictionary<string, object> list = testValues(url);
+
+            Global.Instance.mainForm.InvokeOnUiThreadIfRequired(() => {
+                Global.Instance.mainForm.openPracticalTest(list);
+            });
+        }
+
+        /// <summary>
+        /// The query values of the page's address and the exam server's address (OESUrl), as the
+        /// opened test reads them.
+        /// </summary>
+        private static Dictionary<string, object> testValues(string url)
+        {
             Uri uri = new Uri(url);
             Dictionary<string, object> list = new Dictionary<string, object>();
             foreach (var x in uri.Query.Replace("?", "").Split('&'))
@@ -465,10 +472,7 @@ namespace Secure_Browser_CS_Version
                 list.Add(x.Split('=')[0], x.Split('=')[1]);
             }
             list.Add("OESUrl", ApplicationConfiguration.Instance.getConfigSetting<string>(ApplicationConfiguration.ConfigKey.OESURL));
-
-            Global.Instance.mainForm.InvokeOnUiThreadIfRequired(() => {
-                Global.Instance.mainForm.openPracticalTest(list);
-            });
+            return list;
         }
 
         public void setWaterMarkUserName(string user)

@@ -369,8 +369,8 @@ namespace SecureBrowser.Tests
             }
             finally
             {
-                Directory.Delete(folder, true);
                 File.Delete(Path.Combine(folder, "..", "outside.html"));
+                Directory.Delete(folder, true);
             }
         }
 
