@@ -241,8 +241,10 @@ namespace SecureBrowser.Tests
             try
             {
                 Open();
-                Ui.Wait(() => File.Exists(installer) && Global.Instance.appCloseFlg);
-                Assert.Equal(File.ReadAllText(Path.Combine(server.Folder, "data", "download", "SecureBrowserSetup.msi")), File.ReadAllText(installer));
+                string download = Path.Combine(server.Folder, "data", "download", "SecureBrowserSetup.msi");
+                // The download runs beside the window's hiding: its file is read once it is whole.
+                Ui.Wait(() => File.Exists(installer) && new FileInfo(installer).Length == new FileInfo(download).Length && Global.Instance.appCloseFlg);
+                Assert.Equal(File.ReadAllText(download), File.ReadAllText(installer));
                 Assert.False(Ui.Do(() => Global.Instance.mainForm.Visible || frmloading.Instance.Visible));
             }
             finally

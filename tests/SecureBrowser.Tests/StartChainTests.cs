@@ -352,9 +352,10 @@ namespace SecureBrowser.Tests
             next = Ui.Get<Button>(keyboard, "btnNext");
             for (int key = 0; key < Convert.ToInt32(clsGetSettings.keyboardRandomCount); key++)
             {
-                string shown = Ui.Do(() => letter.Text);
-                Ui.X("type", shown);
-                Ui.Wait(() => letter.Text != shown || next.Enabled);
+                // The next letter may be the same one: the count of correct keys tells the key was taken.
+                int turns = Ui.Do(() => Ui.Get<int>(keyboard, "KeyboardTurns"));
+                Ui.X("type", Ui.Do(() => letter.Text));
+                Ui.Wait(() => Ui.Get<int>(keyboard, "KeyboardTurns") > turns);
             }
             Ui.Wait(() => next.Enabled);
             Ui.Press(next);
