@@ -118,7 +118,7 @@ namespace Secure_Browser_CS_Version
                     if (hasShownNetworkError)
                         hasShownNetworkError = false;
                 }
-                else if (status == UrlRequestStatus.Failed || status == UrlRequestStatus.Canceled)
+                else if (status == UrlRequestStatus.Failed)
                 {
                     if (!hasShownNetworkError)
                     {
