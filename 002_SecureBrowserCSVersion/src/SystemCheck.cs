@@ -495,20 +495,24 @@ namespace Secure_Browser_CS_Version
                 {
                     for (int i = 0; i < (gvListSysCheckAttributes.Rows.Count); i++)
                     {
-                        gvListSysCheckAttributes.Rows[i].Cells[2].Value = dtItems.Rows[i]["RequiredLevel"].ToString();
+                        int row = i;
+                        this.InvokeOnUiThreadIfRequired(() =>
+                        {
+                            gvListSysCheckAttributes.Rows[row].Cells[2].Value = dtItems.Rows[row]["RequiredLevel"].ToString();
 
-                        // Column index 2 is StatusValue, stored as a bool when the table was
-                        // filled.
-                        if (Convert.ToBoolean(dtItems.Rows[i][2]))
-                        {
-                            Bitmap tick = new Bitmap(clsApplicationSettings.GetApplicationPath() + "\\Resources\\newtick.png");
-                            ((DataGridViewImageCell)gvListSysCheckAttributes.Rows[i].Cells[4]).Value = tick;
-                        }
-                        else
-                        {
-                            Bitmap cross = new Bitmap(clsApplicationSettings.GetApplicationPath() + "\\Resources\\newcross.png");
-                            ((DataGridViewImageCell)gvListSysCheckAttributes.Rows[i].Cells[4]).Value = cross;
-                        }
+                            // Column index 2 is StatusValue, stored as a bool when the table was
+                            // filled.
+                            if (Convert.ToBoolean(dtItems.Rows[row][2]))
+                            {
+                                Bitmap tick = new Bitmap(clsApplicationSettings.GetApplicationPath() + "\\Resources\\newtick.png");
+                                ((DataGridViewImageCell)gvListSysCheckAttributes.Rows[row].Cells[4]).Value = tick;
+                            }
+                            else
+                            {
+                                Bitmap cross = new Bitmap(clsApplicationSettings.GetApplicationPath() + "\\Resources\\newcross.png");
+                                ((DataGridViewImageCell)gvListSysCheckAttributes.Rows[row].Cells[4]).Value = cross;
+                            }
+                        });
                         // Each row pauses 500 ms so the ticks and crosses appear one by one. The
                         // five rows take about 2.5 s before isProceed is set.
                         Thread.Sleep(500);
