@@ -465,13 +465,20 @@ namespace Secure_Browser_CS_Version
         }
         /// <summary>
         /// Reads the page's facecount field once a second. Result blocks the UI thread until the
-        /// script returns, and the value it returns is not used.
+        /// script returns, and a non-empty, non-zero value enables the Yes and No buttons.
         /// </summary>
         private void tmrFacecount_Tick(object sender, EventArgs e)
         {
             try
             {
                 var checkScript = this.webcamBrowser.GetMainFrame().EvaluateScriptAsync(string.Format("document.getElementById('facecount').value;"), "about:blank", 1, null).Result;
+                if (checkScript.Result != null && checkScript.Result.ToString() != "0" && checkScript.Result.ToString() != "")
+                {
+                    btnYesCam.Enabled = true;
+                    btnNoCam.Enabled = true;
+                    btnYesCam.BackColor = Color.SteelBlue;
+                    btnYesCam.ForeColor = Color.White;
+                }
             }
             catch (Exception ex)
             {
@@ -499,8 +506,8 @@ namespace Secure_Browser_CS_Version
         {
             try
             {
-                // DeactivatingWebcamYesNoButtons leaves both buttons disabled. Nothing in this
-                // method enables them again.
+                // DeactivatingWebcamYesNoButtons leaves both buttons disabled. tmrFacecount_Tick
+                // enables them once the page reports a face count.
                 DeactivatingWebcamYesNoButtons();
                 picWebcam.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + "\\Resources\\camera-blue-arrow.png");
                 lblErroMsg.Text = "";
@@ -558,8 +565,9 @@ namespace Secure_Browser_CS_Version
             lblErroMsg.Text = "";
             pnlweb.Visible = false;
             pnlweb.Size = new Size(1, 1);
-            // Remove only detaches the control. A new browser is created on the next visit.
+            // The browser is detached and disposed. A new browser is created on the next visit.
             pnlweb.Controls.Remove(webcamBrowser);
+            if (webcamBrowser != null) webcamBrowser.Dispose();
         }
         private void DeactivatingWebcamYesNoButtons()
         {
@@ -1077,9 +1085,10 @@ namespace Secure_Browser_CS_Version
                 {
                     picMicrophone.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + "\\Resources\\mic-blue-arrow.png");
                     lblErroMsg.Visible = false;
-                    // Any earlier microphone browser is detached before a new one is created, so
-                    // the panel holds only one.
+                    // Any earlier microphone browser is detached and disposed before a new one is
+                    // created, so the panel holds only one.
                     pnlMic.Controls.Remove(micBrowser);
+                    if (micBrowser != null) micBrowser.Dispose();
                     IntegratingMicrophone();
                     pnlMic.Location = new Point(125, 200);
                     pnlMic.Size = new Size(435, 180);
@@ -1125,6 +1134,7 @@ namespace Secure_Browser_CS_Version
                         btnNext.ForeColor = Color.White;
                         lblContent.ForeColor = Color.Green;
                         pnlMic.Controls.Remove(micBrowser);
+                        micBrowser.Dispose();
                         pnlMic.Visible = false;
                         lblContent.Location = new Point(100, 400);
                         lblContent.Visible = true;
