@@ -31,9 +31,9 @@ namespace Secure_Browser_CS_Version
                 tmrBlinkLabel.Tick += new EventHandler(tmrBlinkLabel_Tick);
                 tmrBlinkLabel.Start();
 
-                // Turns start at 1, not 0, so only count - 1 letters are shown and checked before
+                // Turns start at 0, so count letters are shown and checked before
                 // completion.
-                KeyboardTurns = 1;
+                KeyboardTurns = 0;
                 wizMain.picKeyboard.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + @"\Resources\keyboard-blue-arrow.png");
                 this.pnlKeyboard.BackColor = Color.FromArgb(245, 245, 245);
                 this.lblHeading.ForeColor = Color.FromArgb(77, 77, 77);
@@ -110,16 +110,19 @@ namespace Secure_Browser_CS_Version
         {
             try
             {
-              // The comparison is case-sensitive. Only capitals are generated, so a lowercase
-              // press, for example with Caps Lock off, counts as wrong. Convert.ToChar throws
+              // The comparison ignores case, so a lowercase press, for example with Caps Lock
+              // off, counts as right. Convert.ToChar throws
               // unless each string is exactly one character long.
-              if (Convert.ToChar(randomAlphabet) == Convert.ToChar(enteredAlpbhabet))
+              if (Convert.ToChar(randomAlphabet) == char.ToUpperInvariant(Convert.ToChar(enteredAlpbhabet)))
                     {
                         wizMain.picKeyboard.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + @"\Resources\keyboard-blue-arrow.png");
                         // The guard keeps KeyboardTurns from passing count + 1. The KeyPress
                         // handler stops checking once turns equal the count.
                         KeyboardTurns = (KeyboardTurns <= Convert.ToInt32(clsGetSettings.keyboardRandomCount)) ? KeyboardTurns + 1 : KeyboardTurns;
-                        showingRandomKeyboardAlphabet();
+                        if (KeyboardTurns == Convert.ToInt32(clsGetSettings.keyboardRandomCount))
+                            KeyboardCheckingCompleted();
+                        else
+                            showingRandomKeyboardAlphabet();
                     }
                     else
                     {
@@ -169,9 +172,9 @@ namespace Secure_Browser_CS_Version
                 // Handled stops the key from reaching the focused button. The form gets keys first
                 // because KeyPreview is set in the designer.
                 e.Handled = true;
-                // Completion fires on the key press after KeyboardTurns reaches the configured
-                // count, and that press is not checked. With a count of 3, turns go 1→2→3 over two
-                // correct letters, and the third press of any key completes the test.
+                // Completion fires in CheckingKeyboardWorking on the correct press that brings
+                // KeyboardTurns to the configured count. With a count of 3, turns go 0→1→2→3 over
+                // three correct letters, and the third correct letter completes the test.
                 if (KeyboardTurns == Convert.ToInt32(clsGetSettings.keyboardRandomCount))
                 {
                     KeyboardCheckingCompleted();
