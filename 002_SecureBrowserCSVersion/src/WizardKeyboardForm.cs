@@ -115,9 +115,9 @@ namespace Secure_Browser_CS_Version
         {
             try
             {
-                // The comparison is an exact char match, so a lower-case key press never matches
+                // The comparison ignores case, so a lower-case key press also matches
                 // the upper-case letter shown.
-                if (Convert.ToChar(randomAlphabet) == Convert.ToChar(enteredAlpbhabet))
+                if (Convert.ToChar(randomAlphabet) == Char.ToUpperInvariant(Convert.ToChar(enteredAlpbhabet)))
                 {
                     wizMain.picKeyboard.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + @"\Resources\keyboard-blue-arrow.png");
                     // A setting that cannot be parsed throws here, and the catch below then

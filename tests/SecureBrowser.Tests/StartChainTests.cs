@@ -353,8 +353,9 @@ namespace SecureBrowser.Tests
             for (int key = 0; key < Convert.ToInt32(clsGetSettings.keyboardRandomCount); key++)
             {
                 // The next letter may be the same one: the count of correct keys tells the key was taken.
+                // The first letter's key is pressed without Shift.
                 int turns = Ui.Do(() => Ui.Get<int>(keyboard, "KeyboardTurns"));
-                Ui.X("type", Ui.Do(() => letter.Text));
+                Ui.X("type", key == 0 ? Ui.Do(() => letter.Text).ToLower() : Ui.Do(() => letter.Text));
                 Ui.Wait(() => Ui.Get<int>(keyboard, "KeyboardTurns") > turns);
             }
             Ui.Wait(() => next.Enabled);
