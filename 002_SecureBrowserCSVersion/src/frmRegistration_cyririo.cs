@@ -402,7 +402,7 @@ namespace Secure_Browser_CS_Version
 
         private void gvOnline_CellClick(object sender, DataGridViewCellEventArgs e) {
             if(e.ColumnIndex > 0 && gvOnline.Columns[e.ColumnIndex].Name == "" && e.RowIndex != -1) {
-                var row = ds.Tables[0].Rows[e.RowIndex];
+                var row = ((DataRowView)gvOnline.Rows[e.RowIndex].DataBoundItem).Row;
                 if (row != null){
                     ApplicationConfiguration.Instance.setOnlineApplicationConfig(row);
                     gvOnline.Visible = false;
