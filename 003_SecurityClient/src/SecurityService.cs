@@ -197,7 +197,7 @@ namespace SecurityClient
 
             try
             {
-                fis = File.Open(inputFileName, FileMode.Open);
+                fis = File.Open(inputFileName, FileMode.Open, FileAccess.Read, FileShare.Read);
                 long inputFileSize = fis.Length;
                 
                 if(inputFileSize > 0)
