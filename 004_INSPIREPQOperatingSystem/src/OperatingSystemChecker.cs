@@ -539,7 +539,7 @@ namespace INSPIREPQ.OperatingSystem
                     {
                         String textfilename = textFile.ToString();
 
-                        if (textfilename.ToUpper().Contains("ADDRESS"))
+                        if (textfilename.ToUpper().Contains("ADDRESS.TXT"))
                         {
                             //Deleting address.txt File from Desktop of the System
 
@@ -570,7 +570,7 @@ namespace INSPIREPQ.OperatingSystem
                     {
                         String textfilename = textFile.ToString();
 
-                        if (textfilename.ToUpper().Contains("PROJECT_PRESENTATION"))
+                        if (textfilename.ToUpper().Contains("PROJECT_PRESENTATION.PPT"))
                         {
                             //Deleting project_presentation.ppt File from Desktop of the System
 

@@ -51,6 +51,11 @@ namespace Libraries.Tests
             Assert.True(checker.GetResult(code));
             Assert.True(checker.ResetToDefault(code));
             Assert.False(Directory.Exists(path) || File.Exists(path));
+            // A desktop file of the candidate's own whose name holds the task's words stays.
+            string own = Path.Combine(home, "Desktop", "Address list of Project_Presentation.docx");
+            File.WriteAllText(own, "");
+            checker.ResetToDefault(code);
+            Assert.True(File.Exists(own));
         }
 
         [Theory, InlineData("IS119"), InlineData("IS122")]
