@@ -563,10 +563,10 @@ namespace PracticalOES
                 // If start is greater than end, the loop never runs and the result is true.
                 for (j = m_Start; j <= loopTo; j++)
                 {
-                    // The cell object is compared late-bound with the counter, which goes through
-                    // the cell's default Value. A cell holding the text "1" is compared under VB
-                    // rules, not as a plain object comparison.
-                    if (Operators.ConditionalCompareObjectNotEqual(sheet.Cells[m_Row, m_Col], j, false))
+                    // The cell's Value is read late-bound and compared with the counter. A cell
+                    // holding the text "1" is compared under VB rules, not as a plain object
+                    // comparison.
+                    if (Operators.ConditionalCompareObjectNotEqual(NewLateBinding.LateGet(sheet.Cells[m_Row, m_Col], null, "Value", new object[0], null, null, null), j, false))
                     {
                         exists = false;
                         break;
@@ -916,11 +916,10 @@ namespace PracticalOES
             try
             {
                 // This is true when the formula text from the second character starts with
-                // m_Formula, ignoring case. It is also true whenever the formula begins with "="
-                // or "+". The second test makes any formula at all pass, whatever m_Formula is.
+                // m_Formula, ignoring case, and the formula also begins with "=" or "+".
                 // With m_Formula "sum" and the formula "=SUM(A1)", characters 2 to 4 are "SUM",
                 // which matches.
-                if (Operators.CompareString(Strings.LCase(Strings.Mid(Conversions.ToString(modDeclarations.interop_MSExcel.ActiveCell.Formula), 2, Strings.Len(m_Formula))), Strings.LCase(m_Formula), false) == 0 | Operators.CompareString(Strings.Mid(Conversions.ToString(modDeclarations.interop_MSExcel.ActiveCell.Formula), 1, 1), "=", false) == 0 | Operators.CompareString(Strings.Mid(Conversions.ToString(modDeclarations.interop_MSExcel.ActiveCell.Formula), 1, 1), "+", false) == 0)
+                if (Operators.CompareString(Strings.LCase(Strings.Mid(Conversions.ToString(modDeclarations.interop_MSExcel.ActiveCell.Formula), 2, Strings.Len(m_Formula))), Strings.LCase(m_Formula), false) == 0 & (Operators.CompareString(Strings.Mid(Conversions.ToString(modDeclarations.interop_MSExcel.ActiveCell.Formula), 1, 1), "=", false) == 0 | Operators.CompareString(Strings.Mid(Conversions.ToString(modDeclarations.interop_MSExcel.ActiveCell.Formula), 1, 1), "+", false) == 0))
                 {
                     functionReturnValue = true;
                 }
@@ -2068,9 +2067,9 @@ namespace PracticalOES
                         {
                             foreach (Microsoft.Office.Interop.Excel.Hyperlink hyper in range.Hyperlinks)
                             {
-                                // The hyperlink Address must equal sheetName exactly and
-                                // case-sensitively.
-                                if (Operators.CompareString(hyper.Address, sheetName, false) == 0)
+                                // The hyperlink Address, or the sheet part of its SubAddress,
+                                // must equal sheetName exactly and case-sensitively.
+                                if (Operators.CompareString(hyper.Address, sheetName, false) == 0 | Operators.CompareString(Strings.Split(hyper.SubAddress, "!", -1, CompareMethod.Binary)[0].Trim('\''), sheetName, false) == 0)
                                 {
                                     functionReturnValue = true;
                                     return functionReturnValue;
@@ -2371,15 +2370,12 @@ namespace PracticalOES
                 functionReturnValue = false;
                 {
                     sheet = (Worksheet)modDeclarations.interop_MSExcel.ActiveSheet;
-                    foreach (Microsoft.Office.Interop.Excel.Shapes imgFront in sheet.Shapes)
+                    foreach (Microsoft.Office.Interop.Excel.Shape imgFront in sheet.Shapes)
                     {
-                        // Each item is cast to the Shapes collection type and its first item's
-                        // fill colour is read. Any cast or COM failure is rethrown.
-                        name = Color.FromArgb(imgFront.Item(1).Fill.BackColor.RGB);
-                        // The inner comparison yields a Boolean, which is then compared with
-                        // colorName. The result depends on how VB compares that Boolean with the
-                        // colorName string.
-                        if (Operators.ConditionalCompareObjectEqual(Operators.CompareObjectEqual(NewLateBinding.LateGet(imgFront, null, "Type", new object[0], null, null, null), Conversions.ToString(13) + name.Name, false), colorName, false))
+                        // Each shape's fill colour is read. Any COM failure is rethrown.
+                        name = Color.FromArgb(imgFront.Fill.BackColor.RGB);
+                        // A picture shape counts when its fill colour name equals colorName.
+                        if (imgFront.Type == Microsoft.Office.Core.MsoShapeType.msoPicture & Operators.CompareString(name.Name, colorName, false) == 0)
                             functionReturnValue = true;
                     }
                 }
