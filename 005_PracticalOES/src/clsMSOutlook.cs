@@ -334,7 +334,7 @@ namespace PracticalOES
                         if (Operators.CompareString(Strings.LCase(Item.ItemProperties[j].Name), Strings.LCase(m_Item), false) == 0)
                         {
                             object ItemProperty = Item.ItemProperties[j];
-                            return Conversions.ToString(NewLateBinding.LateIndexGet(ItemProperty, new object[] { 1 }, null));
+                            return Conversions.ToString(NewLateBinding.LateGet(ItemProperty, null, "Value", new object[] { }, null, null, null));
                         }
                     }
                 }
@@ -849,9 +849,8 @@ namespace PracticalOES
             Outlook.MAPIFolder objContact = objNamespace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderContacts);
             for (int i = 1, loopTo = objContact.Items.Count; i <= loopTo; i++)
             {
-                // The item object itself is passed to LCase here, not its Subject, so the
-                // comparison depends on how the late-bound call turns the item into text.
-                if (Operators.ConditionalCompareObjectEqual(NewLateBinding.LateGet((object)null, typeof(Strings), "LCase", new object[] { objContact.Items[i] }, null, null, null), Strings.LCase(m_String), false))
+                // The item's Subject is passed to LCase here, so matching ignores case.
+                if (Operators.ConditionalCompareObjectEqual(NewLateBinding.LateGet((object)null, typeof(Strings), "LCase", new object[] { NewLateBinding.LateGet(objContact.Items[i], null, "Subject", new object[] { }, null, null, null) }, null, null, null), Strings.LCase(m_String), false))
                 {
                     Outlook.ContactItem Item = (Outlook.ContactItem)objContact.Items[i];
                     // Delete moves the contact to Deleted Items, which TotalContacts can count
