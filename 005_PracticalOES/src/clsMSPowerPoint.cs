@@ -2596,8 +2596,8 @@ namespace PracticalOES
 
         /// <summary>
         /// Walks every shape and, for those in the 30–49 preset range, reads the font colour as RGB
-        /// text. After the loops, result is set to the text of false, which replaces whatever was
-        /// read.
+        /// text. The first such colour is returned; when none is found, result is set to the text
+        /// of false.
         /// </summary>
         public string WordArtColor()
         {
@@ -2620,6 +2620,7 @@ namespace PracticalOES
                                 if (presetEffect > 29 & presetEffect < 50)
                                 {
                                     result = Microsoft.VisualBasic.CompilerServices.Conversions.ToString(shape.TextFrame.TextRange.Font.Color.RGB);
+                                    return result;
                                 }
                             }
                         }
@@ -4338,9 +4339,8 @@ namespace PracticalOES
                             while (shapeEnumerator.MoveNext())
                             {
                                 Microsoft.Office.Interop.PowerPoint.Shape shape = (Microsoft.Office.Interop.PowerPoint.Shape)shapeEnumerator.Current;
-                                // AndObject evaluates both sides, so SmartArt.Color is read even
-                                // on shapes without SmartArt; such a read throws to the caller.
-                                if (Microsoft.VisualBasic.CompilerServices.Conversions.ToBoolean(Operators.AndObject((object)(shape.HasSmartArt == MsoTriState.msoTrue), Operators.CompareObjectNotEqual((object)shape.SmartArt.Color.Name, NewLateBinding.LateIndexGet(defaultColors, new object[1] { (object)1 }, (string[])null), false))))
+                                // SmartArt.Color is read only on shapes that have SmartArt.
+                                if (shape.HasSmartArt == MsoTriState.msoTrue && Microsoft.VisualBasic.CompilerServices.Conversions.ToBoolean(Operators.CompareObjectNotEqual((object)shape.SmartArt.Color.Name, NewLateBinding.LateIndexGet(defaultColors, new object[1] { (object)1 }, (string[])null), false)))
                                 {
                                     return true;
                                 }
@@ -4373,7 +4373,7 @@ namespace PracticalOES
 
         /// <summary>
         /// The result is true when a SmartArt shape's text is anything other than the exact word
-        /// "Text". The &amp; operator reads TextFrame even on shapes that are not SmartArt.
+        /// "Text". TextFrame is read only on SmartArt shapes.
         /// </summary>
         public bool IsSmartArtTextInserted()
         {
@@ -4391,7 +4391,7 @@ namespace PracticalOES
                             while (shapeEnumerator.MoveNext())
                             {
                                 Microsoft.Office.Interop.PowerPoint.Shape shape = (Microsoft.Office.Interop.PowerPoint.Shape)shapeEnumerator.Current;
-                                if (shape.HasSmartArt == MsoTriState.msoTrue & Operators.CompareString(shape.TextFrame.TextRange.Text, "Text", false) != 0)
+                                if (shape.HasSmartArt == MsoTriState.msoTrue && Operators.CompareString(shape.TextFrame.TextRange.Text, "Text", false) != 0)
                                 {
                                     return true;
                                 }
@@ -4527,7 +4527,7 @@ namespace PracticalOES
                             while (shapeEnumerator.MoveNext())
                             {
                                 Microsoft.Office.Interop.PowerPoint.Shape shape = (Microsoft.Office.Interop.PowerPoint.Shape)shapeEnumerator.Current;
-                                if (shape.TextFrame.TextRange.Text.Length > 0 && Operators.CompareString(System.Drawing.Color.FromArgb(shape.TextFrame.TextRange.Font.Color.RGB).Name, defaultColor, false) != 0)
+                                if (shape.HasTextFrame == MsoTriState.msoTrue && shape.TextFrame.TextRange.Text.Length > 0 && Operators.CompareString(System.Drawing.Color.FromArgb(shape.TextFrame.TextRange.Font.Color.RGB).Name, defaultColor, false) != 0)
                                 {
                                     return true;
                                 }
