@@ -991,9 +991,8 @@ namespace PracticalOES
 			{
 				// Start the proper functionality of the function.
 				Microsoft.Office.Interop.Word.Document MSWord = modDeclarations.interop_MSWord.ActiveDocument;
-				// Always reads column 1 of the first table in points. The m_Col argument is not
-				// used.
-				functionReturnValue = MSWord.Tables[1].Columns[1].Width;
+				// Reads column m_Col of the first table in points.
+				functionReturnValue = MSWord.Tables[1].Columns[m_Col].Width;
 			}
 			catch (Exception ex)
 			{
@@ -1011,8 +1010,8 @@ namespace PracticalOES
 			{
 				// Start the proper functionality of the function.
 				Microsoft.Office.Interop.Word.Document MSWord = modDeclarations.interop_MSWord.ActiveDocument;
-				// Always reads row 1 of the first table. The m_Row argument is not used.
-				functionReturnValue = MSWord.Tables[1].Rows[1].Height;
+				// Reads row m_Row of the first table.
+				functionReturnValue = MSWord.Tables[1].Rows[m_Row].Height;
 			}
 			catch (Exception ex)
 			{
@@ -1746,10 +1745,10 @@ namespace PracticalOES
 			string[] arrBorder = Strings.Split(strLRTB, ",");
 			try
 			{
-				// Needs at least four comma parts, in the order left, right, right, top. The side
+				// Needs at least four comma parts, in the order left, right, bottom, top. The side
 				// borders only need to meet a minimum line style, while the top border must match
 				// exactly. Fewer parts throw to the caller.
-				if ((int)MSWord.Sections[1].Borders[Word.WdBorderType.wdBorderLeft].LineStyle >= Conversions.ToDouble(arrBorder[0]) & (int)MSWord.Sections[1].Borders[Word.WdBorderType.wdBorderRight].LineStyle >= Conversions.ToDouble(arrBorder[1]) & (int)MSWord.Sections[1].Borders[Word.WdBorderType.wdBorderRight].LineStyle >= Conversions.ToDouble(arrBorder[2]) & (int)MSWord.Sections[1].Borders[Word.WdBorderType.wdBorderTop].LineStyle == Conversions.ToDouble(arrBorder[3]))
+				if ((int)MSWord.Sections[1].Borders[Word.WdBorderType.wdBorderLeft].LineStyle >= Conversions.ToDouble(arrBorder[0]) & (int)MSWord.Sections[1].Borders[Word.WdBorderType.wdBorderRight].LineStyle >= Conversions.ToDouble(arrBorder[1]) & (int)MSWord.Sections[1].Borders[Word.WdBorderType.wdBorderBottom].LineStyle >= Conversions.ToDouble(arrBorder[2]) & (int)MSWord.Sections[1].Borders[Word.WdBorderType.wdBorderTop].LineStyle == Conversions.ToDouble(arrBorder[3]))
 					return true;
 				else
 				{
@@ -1822,7 +1821,7 @@ namespace PracticalOES
 				// files in it throws, the exception is swallowed, and nothing is copied.
 				if (Directory.Exists(m_Source))
 					Directory.Delete(m_Source);
-				else
+				else if (!File.Exists(m_Source))
 				{
 					Directory.CreateDirectory(m_Source);
 				}
