@@ -63,9 +63,9 @@ namespace PracticalOES
                 rtxtQuestion1.Text = strQuestionText.ToString().Trim();
                 rtxtQuestion1.RightToLeft = RightToLeft.Yes;
                 rtxtQuestion1.SelectionAlignment = HorizontalAlignment.Right;
-                // RightMargin is the wrap width in pixels. Lines wrap at 920 px no matter how wide
-                // the box is.
-                rtxtQuestion.RightMargin = 920;
+                // RightMargin is the wrap width in pixels. Lines wrap at 920 px, or at the box's
+                // client width when the box is narrower.
+                rtxtQuestion.RightMargin = Math.Min(920, rtxtQuestion.ClientSize.Width);
                 rtxtQuestion1.Visible = true;
                 cmdExpand1.Visible = false;
             }
