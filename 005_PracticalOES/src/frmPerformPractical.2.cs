@@ -157,12 +157,18 @@ namespace PracticalOES
                     // An id of 0 means no tracker process is recorded.
                     if (this.trackerApplicationId != 0)
                     {
-                        // GetProcessById throws if the process has already exited. That sends the
-                        // submit to the outer catch, which marks the question for reload.
-                        var proc = System.Diagnostics.Process.GetProcessById(this.trackerApplicationId);
-                        proc.Kill();
-                        proc.WaitForExit();
-                        proc.Dispose();
+                        // GetProcessById throws if the process has already exited. Nothing is
+                        // left to stop then, so the submit carries on.
+                        try
+                        {
+                            var proc = System.Diagnostics.Process.GetProcessById(this.trackerApplicationId);
+                            proc.Kill();
+                            proc.WaitForExit();
+                            proc.Dispose();
+                        }
+                        catch (ArgumentException)
+                        {
+                        }
                         // Cleared after the kill so a repeated submit does not try to kill the
                         // same id again.
                         this.trackerApplicationId = 0;
@@ -436,14 +442,13 @@ namespace PracticalOES
                     }
 
                     // These views and tables are only assigned inside the loop. If table 0 has no
-                    // rows, or no step matches, these calls reach a null reference and the outer
-                    // catch marks the question for reload.
-                    db.Dispose();
-                    cb.Dispose();
-                    fb.Dispose();
-                    eb.Dispose();
-                    aa.Dispose();
-                    bb.Dispose();
+                    // rows, or no step matches, they are still null and are skipped here.
+                    db?.Dispose();
+                    cb?.Dispose();
+                    fb?.Dispose();
+                    eb?.Dispose();
+                    aa?.Dispose();
+                    bb?.Dispose();
                     ds.Dispose();
 
                     // Open Common Folder  - Enrolment destination Folder
