@@ -45,8 +45,11 @@ public partial class frmPerformPractical : global::System.Windows.Forms.Form
                 }
                 global::PracticalOES.My.MyProject.Computer.Network.DownloadFile(modDeclarations.oesAppUrl + "resources/WebFiles/images/" + strPRFileName, trackerXTemplateFile);
                 global::System.Diagnostics.Process objPP = global::System.Diagnostics.Process.Start(trackerXTemplateFile);
-                templateApplicationId = objPP.Id;
-                global::System.Diagnostics.Process.GetProcessById(templateApplicationId).WaitForInputIdle();
+                if (objPP != null)
+                {
+                    templateApplicationId = objPP.Id;
+                    global::System.Diagnostics.Process.GetProcessById(templateApplicationId).WaitForInputIdle();
+                }
             }
         }
         catch (global::System.Exception e)
