@@ -60,6 +60,7 @@ namespace PracticalOES
 					// view; the filter value is appended unquoted, so it has to be a plain number.
 					dvComponent.RowFilter = "FKITEMLANGUAGEID=" + dsPracticalAnswer.Tables[0].Rows[0]["FKITEMLANGUAGEID"];
 					dvComponent.Sort = "ANSWER_CODE";
+					dtComponent = dvComponent.ToTable();
 					int endIndex = (dtComponent.Rows.Count - 1);
 					// This method only ever sets blAnswerStatus to false, never to true, so the
 					// caller must set it to true first for a correct answer to pass.
@@ -119,7 +120,7 @@ namespace PracticalOES
 							{
 								// Both sides are lowercased, so cell content matches regardless of
 								// case. A missing Answer_Value is compared as an empty string.
-								if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(RuntimeHelpers.GetObjectValue(Interaction.IIf(modDeclarations.IsDBNull(Conversions.ToString(dtComponent.Rows[iComponent]["Answer_Value"])), "", dtComponent.Rows[iComponent]["Answer_Value"])))), Strings.LCase(objMSExcl.GetCellcontent()), false))
+								if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(RuntimeHelpers.GetObjectValue(Interaction.IIf(Convert.IsDBNull(dtComponent.Rows[iComponent]["Answer_Value"]) || modDeclarations.IsDBNull(Conversions.ToString(dtComponent.Rows[iComponent]["Answer_Value"])), "", dtComponent.Rows[iComponent]["Answer_Value"])))), Strings.LCase(objMSExcl.GetCellcontent()), false))
 								{
 									blAnswerStatus = false;
 								}
