@@ -47,8 +47,9 @@ namespace PracticalOES
                     dvAnswer = dtPractical.DefaultView;
                     dvAnswer.RowFilter = "FKITEMLANGUAGEID=" + ds.Tables[0].Rows[0]["FKITEMLANGUAGEID"];
                     dvAnswer.Sort = "ANSWER_CODE";
-                    // The loop indexes dtPractical.Rows directly. It therefore walks every row in
-                    // table order, not the rows of the filtered and sorted dvAnswer view.
+                    dtPractical = dvAnswer.ToTable();
+                    // The loop indexes dtPractical.Rows directly. It holds a copy of the rows of
+                    // the filtered and sorted dvAnswer view, in that order.
                     var loopTo = Conversions.ToInteger(dtPractical.Rows.Count - 1);
                     // check for the practical
                     for (int i = 0, loopTo1 = loopTo; i <= loopTo1; i++)
@@ -91,7 +92,7 @@ namespace PracticalOES
                         if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "TotalContacts", false))
                         {
                             // Check for answer status
-                            if (Conversions.ToBoolean(Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.TotalContacts(strParams))), false)))
+                            if (Conversions.ToBoolean(Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.TotalContacts(strParams))), false)))
                             {
                                 blAnswerStatus = false;
                             }
@@ -99,7 +100,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "FolderExists", false))
                         {
                             // Check for answer status
-                            if (Conversions.ToBoolean(Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.FolderExist(strParams))), false)))
+                            if (Conversions.ToBoolean(Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.FolderExist(strParams))), false)))
                             {
                                 blAnswerStatus = false;
                             }
@@ -107,7 +108,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "MailAccountExists", false))
                         {
                             // Check for answer status
-                            if (Conversions.ToBoolean(Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.MailAccountExist(strParams))), false)))
+                            if (Conversions.ToBoolean(Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.MailAccountExist(strParams))), false)))
                             {
                                 blAnswerStatus = false;
                             }
@@ -115,7 +116,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "GetTaskProperty", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetTaskProperty(strParams)), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetTaskProperty(strParams)), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -123,7 +124,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "GetPropertyCount", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetPropertyCount(strParams)), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetPropertyCount(strParams)), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -131,7 +132,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "GetContactProperty", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetContactProperty(strParams)), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetContactProperty(strParams)), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -139,7 +140,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "GetNoteProperty", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetNoteProperty(strParams)), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetNoteProperty(strParams)), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -147,7 +148,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "GetAppointmentProperty", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetAppointmentProperty(strParams)), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetAppointmentProperty(strParams)), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -155,7 +156,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "GetMailProperty", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetMailProperty(strParams)), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(objMSOutlook.GetMailProperty(strParams)), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -163,7 +164,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "CreateTask", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateTask(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateTask(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -171,7 +172,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "CreateContact", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateContact(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateContact(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -179,7 +180,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "CreateNote", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateNote(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateNote(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -187,7 +188,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "CreateAppointment", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateAppointment(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateAppointment(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -195,7 +196,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "CreateMail", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateMail(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.CreateMail(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -203,7 +204,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "DeleteAppointment", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteAppointment(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteAppointment(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -211,7 +212,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "DeleteContact", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteContact(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteContact(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -219,7 +220,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "DeleteNote", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteNote(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteNote(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -227,7 +228,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "DeleteTask", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteTask(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteTask(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -235,7 +236,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "DeleteMail", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteMail(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.DeleteMail(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
@@ -243,7 +244,7 @@ namespace PracticalOES
                         else if (Operators.ConditionalCompareObjectEqual(dvTemp[0]["Function_Name"], "MoveMail", false))
                         {
                             // Check for answer status
-                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.MoveMail(strParams))), false))
+                            if (Operators.ConditionalCompareObjectNotEqual(Strings.LCase(Conversions.ToString(Interaction.IIf(Information.IsDBNull(dtPractical.Rows[i]["Answer_Value"]) || IsDBNull(Conversions.ToString(dtPractical.Rows[i]["Answer_Value"])), "", RuntimeHelpers.GetObjectValue(dtPractical.Rows[i]["Answer_Value"])))), Strings.LCase(Conversions.ToString(objMSOutlook.MoveMail(strParams))), false))
                             {
                                 blAnswerStatus = false;
                             }
