@@ -43,6 +43,7 @@ namespace PracticalOES
                     // filter reads "FKITEMLANGUAGEID=7".
                     filteredAnswerCodes.RowFilter = Conversions.ToString(Operators.AddObject("FKITEMLANGUAGEID=", practicalDataset.Tables[0].Rows[0]["FKITEMLANGUAGEID"]));
                     filteredAnswerCodes.Sort = "ANSWER_CODE";
+                    answerCodes = filteredAnswerCodes.ToTable();
                     var funcCodes = practicalDataset.Tables[1];
                     // Each pass checks one expected answer row. The first mismatch ends the loop
                     // (see the break further down).
@@ -73,7 +74,7 @@ namespace PracticalOES
                             // loop.
                             filteredParmArray.RowFilter = Conversions.ToString(Operators.AddObject(Operators.AddObject(Operators.AddObject(Operators.AddObject(Operators.AddObject("FUNCTION_CODE=", answerCodes.Rows[loopCounter]["FUNCTION_CODE"]), " and FKITEMLANGUAGEID="), answerCodes.Rows[loopCounter]["FKITEMLANGUAGEID"]), " and ANSWER_CODE="), answerCodes.Rows[loopCounter]["ANSWER_CODE"]));
 
-                            for (int funcGrpCounter = 0; funcGrpCounter <= filteredParmArray.Count - 1; funcGrpCounter++)
+                            for (int funcGrpCounter = 0; funcGrpCounter <= Math.Min(filteredParmArray.Count, filteredFncGrp.Count) - 1; funcGrpCounter++)
                             {
                                 var paramValues = paramArrays.AsDataView();
                                 // This narrows the match further to a single parameter code, taken
