@@ -376,6 +376,7 @@ namespace PracticalOES
 			{
 				CloseFolder();
 				var FSO = new Scripting.FileSystemObject();
+				if (!string.IsNullOrEmpty(modDeclarations.g_strEnrolmentNo))
 				try
 				{
 					FSO = new Scripting.FileSystemObject();
@@ -384,7 +385,7 @@ namespace PracticalOES
 					Scripting.Folder FSOSubTempFolder;
 					// The folder is the system temp path joined directly to the enrolment number
 					// with no separator added, so Path.GetTempPath must end in a backslash. An
-					// empty enrolment number targets the temp root itself.
+					// empty enrolment number skips this cleanup.
 					FSOTempFolder = FSO.GetFolder(Path.GetTempPath() + modDeclarations.g_strEnrolmentNo);
 					foreach (Scripting.File FSOFiles_loopVariable in FSOTempFolder.Files)
 					{
@@ -505,28 +506,42 @@ namespace PracticalOES
 			{
 				if (trackerApplicationId != 0)
 				{
-					// Kill then WaitForExit so the JSON file below is no longer held open when it
-					// is deleted.
-					var procTemp = Process.GetProcessById(trackerApplicationId);
-					procTemp.Kill();
-					procTemp.WaitForExit();
-					procTemp.Dispose();
-					trackerApplicationId = 0;
+					try
+					{
+						// Kill then WaitForExit so the JSON file below is no longer held open when it
+						// is deleted.
+						var procTemp = Process.GetProcessById(trackerApplicationId);
+						procTemp.Kill();
+						procTemp.WaitForExit();
+						procTemp.Dispose();
+						trackerApplicationId = 0;
+					}
+					catch (Exception ex)
+					{
+						objLog.WriteToErrorLog(ex.Message, ex.StackTrace, "ERROR");
+					}
 				}
 				if (File.Exists(trackerXJsonFile))
 					File.Delete(trackerXJsonFile);
 				if (templateApplicationId != 0)
 				{
-					// GetProcessById throws if the process has already gone, which leaves the
-					// template file below undeleted and skips the hand-back. The id is reset to 0
+					// GetProcessById throws if the process has already gone; that is logged and the
+					// template file below is still deleted. The id is reset to 0
 					// only when a kill actually happens.
-					if (Process.GetProcessById(templateApplicationId).HasExited == false)
+					try
 					{
-						var procTemp = Process.GetProcessById(templateApplicationId);
-						procTemp.Kill();
-						procTemp.WaitForExit();
-						procTemp.Dispose();
-						templateApplicationId = 0;
+						if (Process.GetProcessById(templateApplicationId).HasExited == false)
+						{
+							var procTemp = Process.GetProcessById(templateApplicationId);
+							procTemp.Kill();
+							procTemp.WaitForExit();
+							procTemp.Dispose();
+							templateApplicationId = 0;
+						}
+					}
+					catch (Exception ex)
+					{
+						objLog.WriteToErrorLog(ex.Message, ex.StackTrace, "ERROR");
 					}
 					if (File.Exists(trackerXTemplateFile))
 						File.Delete(trackerXTemplateFile);
