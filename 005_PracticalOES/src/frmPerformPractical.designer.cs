@@ -31,6 +31,7 @@ namespace PracticalOES
 				int loopTo = dtAnswerParameters.Rows.Count - 1;
 				for (int intAP = 0; intAP <= loopTo; intAP++)
 				{
+					parameterValue = "";
 					// Find Function using AnswerCode
 					dtFunction = dsResult.Tables[1];
 					dvResultFunction = dtFunction.AsDataView();
