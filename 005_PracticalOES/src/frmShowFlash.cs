@@ -18,9 +18,9 @@ namespace PracticalOES
 		{
 			// The player is raised 12 pixels above the form's top, then sized to the whole form;
 			// Zoom(100) resets the movie to its normal view.
-			ShkWavFlashPlayer.Top = checked(this.Top - 12);
+			ShkWavFlashPlayer.Top = -12;
 			ShkWavFlashPlayer.Height = this.Height;
-			ShkWavFlashPlayer.Left = this.Left;
+			ShkWavFlashPlayer.Left = 0;
 			ShkWavFlashPlayer.Width = this.Width;
 			ShkWavFlashPlayer.Zoom(100);
 		}
