@@ -138,14 +138,16 @@ namespace PracticalOES
             secCounter++;
             try
             {
-                sec -= 1;
-                if (sec < 10)
+                if (sec != 0)
                 {
-                    this.Label3.Text = "0" + sec.ToString();
+                    sec -= 1;
+                    if (sec < 10)
+                    {
+                        this.Label3.Text = "0" + sec.ToString();
+                    }
+                    else { this.Label3.Text = sec.ToString(); }
                 }
-                else { this.Label3.Text = sec.ToString(); }
-
-                if (sec == 0)
+                else
                 {
                     if (min == 0)
                     {
