@@ -37,7 +37,7 @@ namespace PracticalOES
 
 		internal virtual System.Windows.Forms.Label Label1 {
 			get { return _Label1; }
-			[System.Runtime.CompilerServices.MethodImpl(System.Runtimeable.CompilerServices.MethodImplOptions.Synchronized)]
+			[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.Synchronized)]
 			set { _Label1 = value; }
 		}
 		private System.Windows.Forms.Button _Button1;
