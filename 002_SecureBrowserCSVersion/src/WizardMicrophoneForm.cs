@@ -61,6 +61,7 @@ namespace Secure_Browser_CS_Version
                     wizMain.picMicrophone.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + @"\Resources\mic-blue-arrow.png");
                     lblErroMsg.Visible = false;
                     pnlMic.Controls.Remove(micBrowser);
+                    if (micBrowser != null) micBrowser.Dispose();
                     micBrowser = new ChromiumWebBrowser(clsApplicationSettings.GetApplicationPath() + @"\wizardwindow\microphone.html");
                     pnlMic.Controls.Add(micBrowser);
                     micBrowser.Dock = DockStyle.Fill;
@@ -95,6 +96,7 @@ namespace Secure_Browser_CS_Version
                         btnNext.BackColor = Color.SteelBlue;
                         btnNext.ForeColor = Color.White;
                         pnlMic.Controls.Remove(micBrowser);
+                        micBrowser.Dispose();
                         pnlMic.Visible = false;
                         lblContent.Visible = true;
                         lblContent.ForeColor = Color.Green;

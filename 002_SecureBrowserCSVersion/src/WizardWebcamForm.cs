@@ -118,7 +118,7 @@ namespace Secure_Browser_CS_Version
         }
 
         /// <summary>
-        /// Detaches the webcam browser and stops the face-count polling.
+        /// Detaches and disposes the webcam browser and stops the face-count polling.
         /// </summary>
         private void DeactivatingSecondSessionWebcamWindow()
         {
@@ -127,6 +127,7 @@ namespace Secure_Browser_CS_Version
             btnNoCam.Visible = false;
             pnlweb.Visible = false;
             pnlweb.Controls.Remove(webcamBrowser);
+            if (webcamBrowser != null) webcamBrowser.Dispose();
         }
 
         private void DeactivatingWebcamYesNoButtons()
