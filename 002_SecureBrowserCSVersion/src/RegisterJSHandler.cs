@@ -204,16 +204,18 @@ namespace Secure_Browser_CS_Version
                 byte[] byteBuffer = new byte[1024];
                 long size = 0;
                 DateTime startTime = DateTime.Now;
-                for (int i = 0; i < 1024; i++)
+                for (int i = 0; size < 1048576; i++)
                 {
                     int read = streamResponse.Read(byteBuffer, 0, 1024);
-                    size += 1024;
+                    if (read <= 0)
+                        break;
+                    size += read;
                     double sizeInMb = (double)size / 1048576.0;
                 }
                 TimeSpan T = DateTime.Now - startTime;
                 if (T.TotalMilliseconds > 0)
                 {
-                    BANDWIDTH = Math.Round((1048576.0 * 8) / ((double)T.TotalMilliseconds / 1000.0) / 1048576.0, 2);
+                    BANDWIDTH = Math.Round((size * 8.0) / ((double)T.TotalMilliseconds / 1000.0) / 1048576.0, 2);
                 }
                 else
                 {
@@ -225,7 +227,7 @@ namespace Secure_Browser_CS_Version
             }
             catch (Exception e)
             {
-                throw e;
+                ErrorLogging.WriteErrorLog(e);
             }
         }
 
