@@ -1250,14 +1250,14 @@ namespace Secure_Browser_CS_Version
             lblErroMsg.Text = "";
         }
         /// <summary>
-        /// The comparison is case-sensitive. A lowercase press of the shown letter does not match,
-        /// because the letter is always uppercase.
+        /// The comparison ignores case, so a lowercase press of the shown uppercase letter also
+        /// matches.
         /// </summary>
         private void CheckingKeyboardWorking(string enteredAlpbhabet)
         {
             try
             {
-                if (Convert.ToChar(randomAlphabet) == Convert.ToChar(enteredAlpbhabet))
+                if (Convert.ToChar(randomAlphabet) == Char.ToUpperInvariant(Convert.ToChar(enteredAlpbhabet)))
                 {
                     picKeyboard.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + "\\Resources\\keyboard-blue-arrow.png");
                     // A correct answer moves KeyboardTurns on while it is at most
