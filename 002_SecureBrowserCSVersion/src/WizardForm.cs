@@ -1169,7 +1169,7 @@ namespace Secure_Browser_CS_Version
         #region Keyboard Window
         /// <summary>
         /// Keyboard screen. isKeyboardChecking lets WizardForm_KeyPress treat key presses as
-        /// answers, and KeyboardTurns starts at 1.
+        /// answers, and KeyboardTurns starts at 0.
         /// </summary>
         private void ActivatingKeyboardWindow()
         {
@@ -1179,7 +1179,7 @@ namespace Secure_Browser_CS_Version
                 tmrBlinkLabel.Start();
                 tmrBlinkLabel.Enabled = true;
                 isKeyboardChecking = true;
-                KeyboardTurns = 1;
+                KeyboardTurns = 0;
                 picKeyboard.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + "\\Resources\\keyboard-blue-arrow.png");
                 lblHeading.Visible = true;
                 lblHeading.Location = new Point(80, 20);
@@ -1261,9 +1261,13 @@ namespace Secure_Browser_CS_Version
                 {
                     picKeyboard.Image = Image.FromFile(clsApplicationSettings.GetApplicationPath() + "\\Resources\\keyboard-blue-arrow.png");
                     // A correct answer moves KeyboardTurns on while it is at most
-                    // keyboardRandomCount, and a new letter is shown.
+                    // keyboardRandomCount. The correct answer that brings it to the count
+                    // completes the test; before that, a new letter is shown.
                     KeyboardTurns = KeyboardTurns <= Convert.ToInt32(clsGetSettings.keyboardRandomCount) ? KeyboardTurns + 1 : KeyboardTurns;
-                    showingRandomKeyboardAlphabet();
+                    if (KeyboardTurns == Convert.ToInt32(clsGetSettings.keyboardRandomCount))
+                        KeyboardCheckingCompleted();
+                    else
+                        showingRandomKeyboardAlphabet();
                 }
                 else
                 {
@@ -1352,9 +1356,8 @@ namespace Secure_Browser_CS_Version
                 {
                     e.Handled = true;
 
-                    // Once KeyboardTurns equals the count, the next key press of any kind
-                    // completes the test. With a count of 3, turns 1 and 2 each need a matching
-                    // letter, and the key after that finishes the test.
+                    // With a count of 3, turns 0, 1 and 2 each need a matching letter, and the
+                    // third one completes the test in CheckingKeyboardWorking.
                     if (KeyboardTurns == Convert.ToInt32(clsGetSettings.keyboardRandomCount))
                     {
                         KeyboardCheckingCompleted();
