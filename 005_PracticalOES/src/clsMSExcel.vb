@@ -340,7 +340,7 @@ Public Class clsMSExcel
             Dim isMatch As Boolean = True
 
             For temp = m_Start To m_End
-                If Not ActiveSheet.Cells(m_Row, m_Col) = temp Then
+                If Not ActiveSheet.Cells(m_Row, m_Col).Value = temp Then
                     isMatch = False
                     Exit For
                 End If
@@ -544,7 +544,7 @@ Public Class clsMSExcel
 
     Public Function IsFormula(ByVal m_Formula As String) As Boolean
         Try
-            If (LCase(Mid(interop_MSExcel.ActiveCell.Formula, 2, Len(m_Formula))) = LCase(m_Formula)) Or (Mid(interop_MSExcel.ActiveCell.Formula, 1, 1) = "=") Or (Mid(interop_MSExcel.ActiveCell.Formula, 1, 1) = "+") Then
+            If (LCase(Mid(interop_MSExcel.ActiveCell.Formula, 2, Len(m_Formula))) = LCase(m_Formula)) And ((Mid(interop_MSExcel.ActiveCell.Formula, 1, 1) = "=") Or (Mid(interop_MSExcel.ActiveCell.Formula, 1, 1) = "+")) Then
                 IsFormula = True
             Else
                 IsFormula = False
@@ -1206,8 +1206,8 @@ Public Class clsMSExcel
 
     ''' <summary>
     ''' Scans columns 1 to excelColRange and rows 1 to excelRowRange, activating each cell in turn.
-    ''' The last visited cell, or the matching one, stays active. Address must equal sheetName
-    ''' exactly.
+    ''' The last visited cell, or the matching one, stays active. Address, or for a link within the
+    ''' workbook the sheet part of SubAddress, must equal sheetName exactly.
     ''' </summary>
     Public Function IsHyperLinkSetToOtherSheet(ByVal sheetName As String) As Boolean
         Try
@@ -1223,7 +1223,7 @@ Public Class clsMSExcel
 
                     If xlCell.Hyperlinks.Count > 0 Then
                         For Each hyperlink As Hyperlink In xlCell.Hyperlinks
-                            If hyperlink.Address = sheetName Then
+                            If hyperlink.Address = sheetName Or Split(hyperlink.SubAddress, "!")(0).Trim("'"c) = sheetName Then
                                 Return True
                             End If
                         Next
