@@ -309,7 +309,7 @@ Public Class clsMSOutlook
             If LCase(outlookTask.Subject) = LCase(m_subject) Then
                 For j = 0 To outlookTask.ItemProperties.Count - 1
                     If LCase(outlookTask.ItemProperties(j).Name) = LCase(m_property) Then
-                        GetPropertyCount = outlookTask.ItemProperties(j)(1)
+                        GetPropertyCount = outlookTask.ItemProperties(j).Value
                         Exit Function
                     End If
                 Next j
