@@ -2498,7 +2498,7 @@ Err_Renamed:
             SmartArtColor = False
             For Each slide As Microsoft.Office.Interop.PowerPoint.Slide In interop_MSPowerPoint.ActivePresentation.Slides
                 For Each shape As Microsoft.Office.Interop.PowerPoint.Shape In slide.Shapes
-                    If (shape.HasSmartArt = Microsoft.Office.Core.MsoTriState.msoTrue) And (shape.SmartArt.Color.Name <> bulletCol(1)) Then
+                    If (shape.HasSmartArt = Microsoft.Office.Core.MsoTriState.msoTrue) AndAlso (shape.SmartArt.Color.Name <> bulletCol(1)) Then
                         Return True
                     End If
                 Next
@@ -2517,7 +2517,7 @@ Err_Renamed:
             IsSmartArtTextInserted = False
             For Each slide As Microsoft.Office.Interop.PowerPoint.Slide In interop_MSPowerPoint.ActivePresentation.Slides
                 For Each shape As Microsoft.Office.Interop.PowerPoint.Shape In slide.Shapes
-                    If shape.HasSmartArt = Microsoft.Office.Core.MsoTriState.msoTrue And shape.TextFrame.TextRange.Text <> "Text" Then
+                    If shape.HasSmartArt = Microsoft.Office.Core.MsoTriState.msoTrue AndAlso shape.TextFrame.TextRange.Text <> "Text" Then
                         Return True
                     End If
                 Next
@@ -2557,8 +2557,8 @@ Err_Renamed:
 
     ''' <summary>
     ''' defaultColor is a hex colour name as described at ShapeTextBoxColor, for example "0" for
-    ''' Office RGB 0. Returns True when any shape with text differs from it. A shape with no text
-    ''' frame raises, and the exception is rethrown.
+    ''' Office RGB 0. Returns True when any shape with text differs from it. Shapes with no text
+    ''' frame, such as pictures, are skipped.
     ''' </summary>
     Function TextBoxFontColor(ByVal defaultColor As String) As Boolean
         Try
@@ -2566,7 +2566,7 @@ Err_Renamed:
 
             For Each slide As Microsoft.Office.Interop.PowerPoint.Slide In interop_MSPowerPoint.ActivePresentation.Slides
                 For Each shape As Microsoft.Office.Interop.PowerPoint.Shape In slide.Shapes
-                    If shape.TextFrame.TextRange.Text.Length > 0 Then
+                    If shape.HasTextFrame = Microsoft.Office.Core.MsoTriState.msoTrue AndAlso shape.TextFrame.TextRange.Text.Length > 0 Then
                         Dim c As System.Drawing.Color
                         c = System.Drawing.Color.FromArgb(CInt(shape.TextFrame.TextRange.Font.Color.RGB))
                         If c.Name <> defaultColor Then
