@@ -600,13 +600,13 @@ Public Class clsMSWord
     End Function
     Public Function ColumnWidth(ByVal m_Col As Short) As Double
         Try
-            ColumnWidth = CDbl((interop_MSWord.ActiveDocument.Tables(1).Columns(1).Width))
+            ColumnWidth = CDbl((interop_MSWord.ActiveDocument.Tables(1).Columns(m_Col).Width))
         Catch ex As Exception
         End Try
     End Function
     Public Function RowHeight(ByVal m_Row As Short) As Double
         Try
-            RowHeight = CDbl((interop_MSWord.ActiveDocument.Tables(1).Rows(1).Height))
+            RowHeight = CDbl((interop_MSWord.ActiveDocument.Tables(1).Rows(m_Row).Height))
         Catch ex As Exception
         End Try
     End Function
@@ -1036,10 +1036,10 @@ Public Class clsMSWord
         Dim m_LRTB() As String = Split(strLRTB, ",")
         Try
             ' strLRTB needs at least four comma-separated values, compared in order against the
-            ' left, right, right and top borders. The first three pass when the line style is at
+            ' left, right, bottom and top borders. The first three pass when the line style is at
             ' least the given value; top must match exactly. Fewer values raise, and the exception
             ' is rethrown.
-            If CInt(doc.Sections(1).Borders(Word.WdBorderType.wdBorderLeft).LineStyle) >= m_LRTB(0) And CInt(doc.Sections(1).Borders(Word.WdBorderType.wdBorderRight).LineStyle) >= m_LRTB(1) And CInt(doc.Sections(1).Borders(Word.WdBorderType.wdBorderRight).LineStyle) >= m_LRTB(2) And CInt(doc.Sections(1).Borders(Word.WdBorderType.wdBorderTop).LineStyle) = m_LRTB(3) Then
+            If CInt(doc.Sections(1).Borders(Word.WdBorderType.wdBorderLeft).LineStyle) >= m_LRTB(0) And CInt(doc.Sections(1).Borders(Word.WdBorderType.wdBorderRight).LineStyle) >= m_LRTB(1) And CInt(doc.Sections(1).Borders(Word.WdBorderType.wdBorderBottom).LineStyle) >= m_LRTB(2) And CInt(doc.Sections(1).Borders(Word.WdBorderType.wdBorderTop).LineStyle) = m_LRTB(3) Then
                 Return True
             Else
                 Return False
@@ -1080,7 +1080,7 @@ Public Class clsMSWord
             ' method before the copy.
             If System.IO.Directory.Exists(m_Source) Then
                 System.IO.Directory.Delete(m_Source)
-            Else
+            ElseIf Not System.IO.File.Exists(m_Source) Then
                 System.IO.Directory.CreateDirectory(m_Source)
             End If
 
