@@ -77,7 +77,10 @@ Public Class CategoryTests
                 Dim doc = Session("interop_MSWord").ActiveDocument
                 Dim sentence = doc.Sentences.Add("Dear Sir, ")
                 If right Then sentence.Font.Name = "Arial"
-                doc.Tables.Add(doc.Range(), 2, 2).Cell(2, 1).Range.Text = "450"
+                Dim table = doc.Tables.Add(doc.Range(), 2, 2)
+                table.Cell(2, 1).Range.Text = "450"
+                ' The check reads the second column's width; the first keeps its own.
+                table.Columns(2).Width = 200
             Case "MS Excel"
                 Session("interop_MSExcel").Range("B3").Formula = If(right, "=SUM(B1:B2)", "=B1*B2")
             Case "MS PowerPoint"
