@@ -73,8 +73,8 @@ Public Class frmPRQuestionFooter
             rtxtQuestion1.Text = strQuestionText.ToString.Trim()
             rtxtQuestion1.RightToLeft = RightToLeft.Yes
             rtxtQuestion1.SelectionAlignment = HorizontalAlignment.Right
-            ' Lines wrap at 920 pixels whatever the control's width is.
-            rtxtQuestion.RightMargin = 920
+            ' Lines wrap at 920 pixels, or at the control's width when it is narrower.
+            rtxtQuestion.RightMargin = Math.Min(920, rtxtQuestion.ClientSize.Width)
             rtxtQuestion1.Visible = True
             cmdExpand1.Visible = False
         End If
