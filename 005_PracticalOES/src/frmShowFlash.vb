@@ -8,9 +8,9 @@ Public Class frmShowFlash
     Private Sub frmShowFlash_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The player is raised 12 pixels above the form's top, then sized to the whole form;
         ' Zoom(100) resets the movie to its normal view.
-        ShkWavFlashPlayer.Top = Me.Top - 12
+        ShkWavFlashPlayer.Top = -12
         ShkWavFlashPlayer.Height = Me.Height
-        ShkWavFlashPlayer.Left = Me.Left
+        ShkWavFlashPlayer.Left = 0
         ShkWavFlashPlayer.Width = Me.Width
         ShkWavFlashPlayer.Zoom(100)
     End Sub
