@@ -151,13 +151,6 @@ Public Class use_freeFormQuestionFooter
 
         Try
 
-            timeSeconds -= 1
-            If timeSeconds < 10 Then
-                Label3.Text = "0" & timeSeconds
-            Else
-                Label3.Text = timeSeconds
-            End If
-
             If timeSeconds = 0 Then
                 ' The clock runs out only when both labels reach zero.
                 If timeminus = 0 Then
@@ -180,6 +173,13 @@ Public Class use_freeFormQuestionFooter
                     End If
                     ' The minute rolls over, so seconds restart at 59.
                     timeSeconds = 59
+                    Label3.Text = timeSeconds
+                End If
+            Else
+                timeSeconds -= 1
+                If timeSeconds < 10 Then
+                    Label3.Text = "0" & timeSeconds
+                Else
                     Label3.Text = timeSeconds
                 End If
             End If
