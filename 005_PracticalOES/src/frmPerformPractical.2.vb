@@ -108,12 +108,14 @@ Partial Public Class frmPerformPractical
                                             If strSubjectCategory = "ERATRAC" Then
                                                 If trackerApplicationId <> Nothing Then                       'If tracker x localy and instance id is there
                                                     ' GetProcessById throws if the tracker has already
-                                                    ' exited. That leads to the outer handler, so the
-                                                    ' answer is not saved.
-                                                    Dim objTrackerProcess = Process.GetProcessById(trackerApplicationId)
-                                                    objTrackerProcess.Kill()
-                                                    objTrackerProcess.WaitForExit()
-                                                    objTrackerProcess.Dispose()
+                                                    ' exited; nothing is left to stop then.
+                                                    Try
+                                                        Dim objTrackerProcess = Process.GetProcessById(trackerApplicationId)
+                                                        objTrackerProcess.Kill()
+                                                        objTrackerProcess.WaitForExit()
+                                                        objTrackerProcess.Dispose()
+                                                    Catch ex As ArgumentException
+                                                    End Try
                                                     ' The id is cleared after the process ends, so a
                                                     ' later submit does not look for it again.
                                                     trackerApplicationId = Nothing
