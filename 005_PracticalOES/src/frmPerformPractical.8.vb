@@ -44,8 +44,12 @@ Partial Public Class frmPerformPractical
                     IO.File.Delete(trackerXTemplateFile)
                 End If
                 My.Computer.Network.DownloadFile(oesAppUrl + "resources/WebFiles/images/" + strPRFileName, trackerXTemplateFile)
-                templateApplicationId = Process.Start(trackerXTemplateFile).Id
-                Process.GetProcessById(templateApplicationId).WaitForInputIdle()
+                ' No process comes back when an application that is already running opens the file.
+                Dim objTemplate As Process = Process.Start(trackerXTemplateFile)
+                If objTemplate IsNot Nothing Then
+                    templateApplicationId = objTemplate.Id
+                    Process.GetProcessById(templateApplicationId).WaitForInputIdle()
+                End If
             End If
         Catch ex As Exception
             objLog.WriteToErrorLog(ex.Message, ex.StackTrace, "ERROR")
