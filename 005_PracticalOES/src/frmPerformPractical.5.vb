@@ -41,6 +41,7 @@ Partial Public Class frmPerformPractical
                 ' table, so this filter and sort stay on it after the method ends.
                 dvAnswers.RowFilter = "FKITEMLANGUAGEID=" + ds.Tables(0).Rows(0).Item("FKITEMLANGUAGEID")
                 dvAnswers.Sort = "ANSWER_CODE"
+                dtAnswers = dvAnswers.ToTable()
                 For iAns = 0 To dtAnswers.Rows.Count - 1
                     ' Reset for each answer, so parameters joined for one answer never leak into
                     ' the next.

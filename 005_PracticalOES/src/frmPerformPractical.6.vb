@@ -40,6 +40,7 @@ Partial Public Class frmPerformPractical
                 ' a string literal.
                 dvF.RowFilter = "FKITEMLANGUAGEID=" + ds.Tables(0).Rows(0)("FKITEMLANGUAGEID")
                 dvF.Sort = "ANSWER_CODE"
+                dtF = dvF.ToTable()
 
                 Dim dtI As DataTable = ds.Tables(1)
 

@@ -29,6 +29,7 @@ Partial Public Class frmPerformPractical
                 Dim dvSoftware As DataView = dtMSOutlookCorrectAnswer.DefaultView
                 dvSoftware.RowFilter = "FKITEMLANGUAGEID=" + dsAnswer.Tables(0).Rows(0)("FKITEMLANGUAGEID")
                 dvSoftware.Sort = "ANSWER_CODE"
+                dtMSOutlookCorrectAnswer = dvSoftware.ToTable()
 
                 For i As Integer = 0 To dtMSOutlookCorrectAnswer.Rows.Count - 1
                     strFunctionArguments = ""
