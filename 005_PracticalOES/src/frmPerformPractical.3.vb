@@ -48,13 +48,10 @@ Partial Public Class frmPerformPractical
             dvAnswer.RowFilter = "FKITEMLANGUAGEID=" & dsAnswer.Tables(0).Rows(0)("FKITEMLANGUAGEID")
             dvAnswer.Sort = "ANSWER_CODE"
 
-            ' strPath is cleared once here, not for each answer. Across all answers and
-            ' parameters, a rooted value replaces it and any other value is appended after a
-            ' comma, so a later check can receive text built from an earlier answer's values.
-            strPath = ""
-
             For i = 0 To dtAnswer.Rows.Count - 1
 
+                ' Each answer builds its own strPath.
+                strPath = ""
                 dtAnsStruct = dsAnswer.Tables(1)
                 ' AsDataView makes a new view on each pass, so the filter below never carries over
                 ' from the previous answer.
