@@ -235,6 +235,8 @@ Partial Public Class frmPerformPractical
             Dim FileObj As Scripting.File
             Dim FFObj As Object
             Try
+                ' Without an enrolment number the folder would be the temp folder itself.
+                If g_strEnrolmentNo = "" Then Exit Try
                 FSysObj = New Scripting.FileSystemObject
                 FObj = FSysObj.GetFolder(System.IO.Path.GetTempPath() & g_strEnrolmentNo)
 #Region "****************** Delete file from OES Temp Folder ******************"
