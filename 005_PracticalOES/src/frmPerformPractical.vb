@@ -360,11 +360,15 @@ Partial Public Class frmPerformPractical
                 Dim p As Process
                 ' The tracker is killed and waited on before its JSON file is deleted, so the file
                 ' is not still held by a running process.
-                p = Process.GetProcessById(trackerApplicationId)
-                p.Kill()
-                p.WaitForExit()
-                p.Dispose()
-                trackerApplicationId = 0
+                Try
+                    p = Process.GetProcessById(trackerApplicationId)
+                    p.Kill()
+                    p.WaitForExit()
+                    p.Dispose()
+                    trackerApplicationId = 0
+                Catch ex As Exception
+                    objLog.WriteToErrorLog(ex.Message, ex.StackTrace, "ERROR")
+                End Try
             End If
             If File.Exists(trackerXJsonFile) Then
                 File.Delete(trackerXJsonFile)
@@ -372,14 +376,18 @@ Partial Public Class frmPerformPractical
             If templateApplicationId <> 0 Then
                 ' The template id is cleared only when this code kills the process. The template
                 ' file is deleted whether or not the process was still running.
-                If Not System.Diagnostics.Process.GetProcessById(templateApplicationId).HasExited Then
-                    Dim p As Process
-                    p = Process.GetProcessById(templateApplicationId)
-                    p.Kill()
-                    p.WaitForExit()
-                    p.Dispose()
-                    templateApplicationId = 0
-                End If
+                Try
+                    If Not System.Diagnostics.Process.GetProcessById(templateApplicationId).HasExited Then
+                        Dim p As Process
+                        p = Process.GetProcessById(templateApplicationId)
+                        p.Kill()
+                        p.WaitForExit()
+                        p.Dispose()
+                        templateApplicationId = 0
+                    End If
+                Catch ex As Exception
+                    objLog.WriteToErrorLog(ex.Message, ex.StackTrace, "ERROR")
+                End Try
                 If File.Exists(trackerXTemplateFile) Then
                     File.Delete(trackerXTemplateFile)
                 End If
