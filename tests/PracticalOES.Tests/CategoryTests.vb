@@ -58,6 +58,14 @@ Public Class CategoryTests
     End Sub
 
     <Fact>
+    Public Sub SaveAndNextChecksOnlyTheAnswerRowsOfTheItemsLanguage()
+        ' Item 344010 is item 344003 with its answer rows in Hindi as well.
+        Dim saved = RunItem(344010, Sub() DoTask("MS PowerPoint", True), "lblSubmit")
+
+        Assert.Equal("True", saved("isCorrect").ToString())
+    End Sub
+
+    <Fact>
     Public Sub CancelSavesNothingAndReturnsReasonZero()
         Dim saved = RunItem(Items("MS Word"), Sub() DoTask("MS Word", True), "lblCancel")
 
