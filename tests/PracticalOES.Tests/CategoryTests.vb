@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports AxShockwaveFlashObjects
 Imports Microsoft.Office.Interop
@@ -63,6 +64,21 @@ Public Class CategoryTests
         Dim saved = RunItem(344010, Sub() DoTask("MS PowerPoint", True), "lblSubmit")
 
         Assert.Equal("True", saved("isCorrect").ToString())
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndNextSavesTheAnswerWhenTrackerXHasAlreadyEnded()
+        Dim saved = RunItem(Items("ERATRAC"), Sub()
+                                                  DoTask("ERATRAC", True)
+                                                  ' The candidate has closed TrackerX before Save & Next.
+                                                  Dim bar = Application.OpenForms.OfType(Of frmPerformPractical)().Last()
+                                                  Dim tracker = Process.GetProcessById(GetType(frmPerformPractical).GetField("trackerApplicationId", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(bar))
+                                                  tracker.Kill()
+                                                  tracker.WaitForExit()
+                                              End Sub, "lblSubmit")
+
+        Assert.Equal("True", saved("isCorrect").ToString())
+        Assert.Equal(Steps, saved("answerJSONText").ToString())
     End Sub
 
     <Fact>
