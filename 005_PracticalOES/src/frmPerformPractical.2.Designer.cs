@@ -37,6 +37,7 @@ namespace PracticalOES
 					ydvFunctionParameters = xdtFunctionParameters.DefaultView;
 					ydvFunctionParameters.RowFilter = Conversions.ToString(Operators.AddObject("FKITEMLANGUAGEID=", axPracticalOESService_val.Tables[0].Rows[0]["FKITEMLANGUAGEID"]));
 					ydvFunctionParameters.Sort = "ANSWER_CODE";
+					xdtFunctionParameters = ydvFunctionParameters.ToTable();
 					int loopTo = checked(xdtFunctionParameters.Rows.Count - 1);
 					for (int iLoop = 0; iLoop <= loopTo; iLoop = checked(iLoop + 1))
 					{

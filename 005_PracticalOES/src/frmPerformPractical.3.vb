@@ -47,6 +47,7 @@ Partial Public Class frmPerformPractical
             dvAnswer = dtAnswer.DefaultView
             dvAnswer.RowFilter = "FKITEMLANGUAGEID=" & dsAnswer.Tables(0).Rows(0)("FKITEMLANGUAGEID")
             dvAnswer.Sort = "ANSWER_CODE"
+            dtAnswer = dvAnswer.ToTable()
 
             For i = 0 To dtAnswer.Rows.Count - 1
 

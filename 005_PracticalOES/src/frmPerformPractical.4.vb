@@ -45,11 +45,12 @@ Partial Public Class frmPerformPractical
             ' value it had on entry.
             If dstAnswer.Tables(0).Rows.Count > 0 Then
                 dt3 = dstAnswer.Tables(3)
+                view3 = dt3.DefaultView
+                ' Only the language ID from the first row of Tables(0) goes into this filter.
+                view3.RowFilter = "FKITEMLANGUAGEID=" + dstAnswer.Tables(0).Rows(0).Item("FKITEMLANGUAGEID")
+                view3.Sort = "ANSWER_CODE"
+                dt3 = view3.ToTable()
                 With dt3
-                    view3 = .DefaultView
-                    ' Only the language ID from the first row of Tables(0) goes into this filter.
-                    view3.RowFilter = "FKITEMLANGUAGEID=" + dstAnswer.Tables(0).Rows(0).Item("FKITEMLANGUAGEID")
-                    view3.Sort = "ANSWER_CODE"
                     ' Each row of Tables(3) is one expected result, carrying FUNCTION_CODE,
                     ' ANSWER_CODE, FKITEMLANGUAGEID and Answer_Value.
                     For k = 0 To .Rows.Count - 1

@@ -27,6 +27,7 @@ namespace PracticalOES
 				dtvAnswerParameters = dtAnswerParameters.DefaultView;
 				dtvAnswerParameters.RowFilter = "FKITEMLANGUAGEID=" + dsResult.Tables[0].Rows[0]["FKITEMLANGUAGEID"];
 				dtvAnswerParameters.Sort = "ANSWER_CODE";
+				dtAnswerParameters = dtvAnswerParameters.ToTable();
 				parameterValue = "";
 				int loopTo = dtAnswerParameters.Rows.Count - 1;
 				for (int intAP = 0; intAP <= loopTo; intAP++)
