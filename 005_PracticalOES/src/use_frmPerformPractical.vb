@@ -551,375 +551,375 @@ Public Class use_frmPerformPractical
 
             ' Tables used by position:
             With useDataset
-                Dim pksdtStepInfo As Data.DataTable, isdtStepFunctionInfo As Data.DataView, iudtStepFunctionInfo As Data.DataTable
-                Dim pudvSortedStepFunctionInfo As Data.DataView, isdtStepFunctionParamInfo As Data.DataView, psdtAnswerInfo As Data.DataTable
+                Dim dtFunctionInfo As Data.DataTable, dvFunctionInfo As Data.DataView, dtFunctionParamInfo As Data.DataTable
+                Dim dvSortedFunctionParamInfo As Data.DataView, dvParamValueInfo As Data.DataView, dtParamValueInfo As Data.DataTable
 
                 If .Tables(0).Rows.Count > 0 Then
-                    Dim pudtStepInfo As Data.DataTable = .Tables(3)
-                    Dim dtClone As Data.DataTable = pudtStepInfo.Clone()
+                    Dim dtStepInfo As Data.DataTable = .Tables(3)
+                    Dim dtClone As Data.DataTable = dtStepInfo.Clone()
                     ' The clone retypes ANSWER_CODE as Int32 before the rows are imported, so the
                     ' sort below is numeric. Codes 9 and 10 come out as 9, 10, not "10", "9" as
                     ' they would as text. ImportRow converts each value, so a non-numeric code
                     ' throws.
                     dtClone.Columns("ANSWER_CODE").DataType = Type.GetType("System.Int32")
-                    For Each drStep As Data.DataRow In pudtStepInfo.Rows
+                    For Each drStep As Data.DataRow In dtStepInfo.Rows
                         dtClone.ImportRow(drStep)
                     Next
-                    pudtStepInfo.Dispose()
-                    pudtStepInfo = dtClone
+                    dtStepInfo.Dispose()
+                    dtStepInfo = dtClone
                     dtClone.Dispose()
                     'Here we will pick each step
-                    Dim dvStepInfo As Data.DataView = pudtStepInfo.DefaultView
+                    Dim dvStepInfo As Data.DataView = dtStepInfo.DefaultView
                     ' Only rows for the current skill step are graded. A step with no rows leaves
                     ' the result True.
                     dvStepInfo.RowFilter = "STEPID=" & currentSkillStep.ToString()
                     dvStepInfo.Sort = "ANSWER_CODE"
-                    pudtStepInfo = dvStepInfo.ToTable()
-                    For intRow As Integer = 0 To pudtStepInfo.Rows.Count - 1
+                    dtStepInfo = dvStepInfo.ToTable()
+                    For intRow As Integer = 0 To dtStepInfo.Rows.Count - 1
 
                         strParameterValue = ""
-                        pksdtStepInfo = .Tables(1)
-                        isdtStepFunctionInfo = pksdtStepInfo.AsDataView
+                        dtFunctionInfo = .Tables(1)
+                        dvFunctionInfo = dtFunctionInfo.AsDataView
                         ' The answer row's FUNCTION_CODE picks the function whose Function_Name
                         ' selects the branch below. An answer row whose code has no match in table
                         ' 1 is skipped and counts as passed.
-                        isdtStepFunctionInfo.RowFilter = "FUNCTION_CODE=" + pudtStepInfo.Rows(intRow).Item("FUNCTION_CODE")
+                        dvFunctionInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE")
 
-                        If isdtStepFunctionInfo.Count > 0 Then
+                        If dvFunctionInfo.Count > 0 Then
 
-                            iudtStepFunctionInfo = .Tables(2)
-                            dtClone = iudtStepFunctionInfo.Clone()
+                            dtFunctionParamInfo = .Tables(2)
+                            dtClone = dtFunctionParamInfo.Clone()
                             ' SERIALNO and PARAMETER_CODE are retyped for the same reason, so
                             ' parameters are gathered in numeric serial order.
                             dtClone.Columns("SERIALNO").DataType = Type.GetType("System.Int32")
                             dtClone.Columns("PARAMETER_CODE").DataType = Type.GetType("System.Int32")
-                            For Each drFunction As Data.DataRow In iudtStepFunctionInfo.Rows
+                            For Each drFunction As Data.DataRow In dtFunctionParamInfo.Rows
                                 dtClone.ImportRow(drFunction)
                             Next
-                            iudtStepFunctionInfo.Dispose()
-                            iudtStepFunctionInfo = dtClone
+                            dtFunctionParamInfo.Dispose()
+                            dtFunctionParamInfo = dtClone
                             dtClone.Dispose()
 
-                            pudvSortedStepFunctionInfo = iudtStepFunctionInfo.AsDataView
-                            pudvSortedStepFunctionInfo.RowFilter = "FUNCTION_CODE=" + isdtStepFunctionInfo(0)("FUNCTION_CODE")
-                            pudvSortedStepFunctionInfo.Sort = "SERIALNO, PARAMETER_CODE"
+                            dvSortedFunctionParamInfo = dtFunctionParamInfo.AsDataView
+                            dvSortedFunctionParamInfo.RowFilter = "FUNCTION_CODE=" + dvFunctionInfo(0)("FUNCTION_CODE")
+                            dvSortedFunctionParamInfo.Sort = "SERIALNO, PARAMETER_CODE"
 
-                            For indx As Integer = 0 To pudvSortedStepFunctionInfo.Count - 1
+                            For indx As Integer = 0 To dvSortedFunctionParamInfo.Count - 1
 
-                                psdtAnswerInfo = .Tables(4)
+                                dtParamValueInfo = .Tables(4)
 
-                                isdtStepFunctionParamInfo = psdtAnswerInfo.AsDataView()
+                                dvParamValueInfo = dtParamValueInfo.AsDataView()
                                 ' One value is looked up for each parameter of the function. It
                                 ' must match the answer row on function code, language ID and
                                 ' answer code. A parameter with no stored value is skipped, so the
                                 ' joined string can hold fewer values than the function has
                                 ' parameters.
-                                isdtStepFunctionParamInfo.RowFilter = "FUNCTION_CODE=" + pudtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + pudtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + pudtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString() + " and PARAMETER_CODE=" + pudvSortedStepFunctionInfo(indx).Item("PARAMETER_CODE").ToString()
+                                dvParamValueInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString() + " and PARAMETER_CODE=" + dvSortedFunctionParamInfo(indx).Item("PARAMETER_CODE").ToString()
 
-                                If isdtStepFunctionParamInfo.Count > 0 Then
+                                If dvParamValueInfo.Count > 0 Then
                                     ' Values are joined with commas in SERIALNO, PARAMETER_CODE
                                     ' order. A range "A1" and a size "12" give "A1,12". A value
                                     ' that itself contains a comma cannot be told apart from two
                                     ' values.
-                                    strParameterValue = IIf(strParameterValue = "", isdtStepFunctionParamInfo(0)("PARAMETER_VALUE"), strParameterValue & "," & isdtStepFunctionParamInfo(0)("PARAMETER_VALUE"))
+                                    strParameterValue = IIf(strParameterValue = "", dvParamValueInfo(0)("PARAMETER_VALUE"), strParameterValue & "," & dvParamValueInfo(0)("PARAMETER_VALUE"))
                                 End If
                             Next
 
-                            If isdtStepFunctionInfo(0).Item("Function_Name") = "TotalPages" Then
+                            If dvFunctionInfo(0).Item("Function_Name") = "TotalPages" Then
                                 ' A null Answer_Value is compared as 0 here, and as an empty
                                 ' string in the branches that default to "".
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TotalPages() Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TotalPages() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "PaperOrientation" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.PaperOrientation().ToString() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "PaperOrientation" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.PaperOrientation().ToString() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeRotated" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapeRotated() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeRotated" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapeRotated() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsOpacityAdjusted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsOpacityAdjusted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsOpacityAdjusted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsOpacityAdjusted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeColorBrightness" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ShapeGradientStopsBrightness() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeColorBrightness" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ShapeGradientStopsBrightness() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeBringToFront" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ShapeBringToFront(strParameterValue, 0) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeBringToFront" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ShapeBringToFront(strParameterValue, 0) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "PaperHeight" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.PaperHeight().ToString() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "PaperHeight" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.PaperHeight().ToString() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "PaperWidth" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.PaperWidth().ToString() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "PaperWidth" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.PaperWidth().ToString() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsLeftMargin" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.LeftMargin() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsLeftMargin" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.LeftMargin() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsRightMargin" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.RightMargin() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsRightMargin" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.RightMargin() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTopMargin" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TopMargin() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTopMargin" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TopMargin() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsBottomMargin" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.BottomMargin() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsBottomMargin" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.BottomMargin() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "RemoveShapeOutline" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.RemoveShapeOutline() Then
-                                    blAnswerStatus = False
-                                End If
-
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsSymbolAdded" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsSymbolAdded(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "RemoveShapeOutline" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.RemoveShapeOutline() Then
                                     blAnswerStatus = False
                                 End If
 
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextBold" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TextBoxTextBold() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextItalic" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TextBoxTextItalic() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "RemoveTextBoxOutline" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.RemoveTextBoxOutline() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsImageInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsImageInserted() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsImageLayoutChanged" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsImageLayoutChanged() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, CInt(pudtStepInfo.Rows(intRow).Item("Answer_Value"))) = objMSWrd.IsTextInserted() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeInsertCount" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, CInt(pudtStepInfo.Rows(intRow).Item("Answer_Value"))) > objMSWrd.ShapeInsertCount() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "AlignJustify" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.AlignJustify() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsBulletsInDoc" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsBulletsInDoc() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "BoxBorders" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.BoxBorders(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "BorderColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.BorderColor().ToString() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "PageBgColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.PageBgColor().ToString() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "DocumentFontName" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.DocumentFontName() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "documenttextcolor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.documenttextcolor().ToString() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "DocumentFontSize" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.DocumentFontSize().ToString() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "AlignCenter" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.AlignCenter() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsDocTextBold" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsDocTextBold() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsDocTextUnderLine" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsDocTextUnderLine() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "insertfooter" Then
-                                If pudtStepInfo.Rows(intRow).Item("Answer_Value") = objMSWrd.insertfooter() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "PageBgTexture" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.PageBgTexture() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeText" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ShapeText() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapesGrouped" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapesGrouped() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeInHeader" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapeInHeader() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextInHeader" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsTextInHeader() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "GetFontWeightOfHeader" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.GetFontWeightOfHeader() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsSymbolAdded" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsSymbolAdded(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
 
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsFonSizeChangedOfHeader" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsFonSizeChangedOfHeader(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextBold" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TextBoxTextBold() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ISWaterMarkInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ISWaterMarkInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextItalic" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TextBoxTextItalic() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextBoxInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsTextBoxInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "RemoveTextBoxOutline" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.RemoveTextBoxOutline() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxFillRemoved" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TextBoxFillRemoved() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsImageInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsImageInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxText" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TextBoxText() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsImageLayoutChanged" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsImageLayoutChanged() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextFontSize" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TextBoxTextFontSize(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, CInt(dtStepInfo.Rows(intRow).Item("Answer_Value"))) = objMSWrd.IsTextInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextFontName" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TextBoxTextFontName(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeInsertCount" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, CInt(dtStepInfo.Rows(intRow).Item("Answer_Value"))) > objMSWrd.ShapeInsertCount() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TextBoxTextColor(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "AlignJustify" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.AlignJustify() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextAlign" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TextBoxTextAlign() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsBulletsInDoc" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsBulletsInDoc() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsExcelImported" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsExcelImported() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "BoxBorders" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.BoxBorders(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsCoverPage" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsCoverPage() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "BorderColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.BorderColor().ToString() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "GetPageBgColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.GetPageBgColor() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "PageBgColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.PageBgColor().ToString() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "insertheader" Then
-                                If pudtStepInfo.Rows(intRow).Item("Answer_Value") = objMSWrd.insertheader() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "DocumentFontName" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.DocumentFontName() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeInFooter" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapeInFooter() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "documenttextcolor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.documenttextcolor().ToString() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "DocMode" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.DocMode(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "DocumentFontSize" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.DocumentFontSize().ToString() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "CheckShapeType" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.CheckShapeType(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "AlignCenter" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.AlignCenter() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TableContent" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TableContent() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsDocTextBold" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsDocTextBold() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TableTextFontSize" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TableTextFontSize() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsDocTextUnderLine" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsDocTextUnderLine() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TableTextColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TableTextColor() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "insertfooter" Then
+                                If dtStepInfo.Rows(intRow).Item("Answer_Value") = objMSWrd.insertfooter() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TableBkColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TableBkColor() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "PageBgTexture" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.PageBgTexture() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "checkMailWizardStatus" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) > objMSWrd.getMailWizardStatus() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeText" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ShapeText() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "previewLetters" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.getMailWizardStatus() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapesGrouped" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapesGrouped() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ListofRecipients" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ListofRecipients() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeInHeader" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapeInHeader() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ListofAddressBlock" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ListofAddressBlock() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextInHeader" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsTextInHeader() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ISShapeFill" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ISShapeFill(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "GetFontWeightOfHeader" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.GetFontWeightOfHeader() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTableInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsTableInserted() Then
+
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsFonSizeChangedOfHeader" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsFonSizeChangedOfHeader(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "RemoveAllTablesBorder" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.RemoveAllTablesBorder() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ISWaterMarkInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ISWaterMarkInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "CheckTablesBorderColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.CheckTablesBorderColor() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextBoxInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsTextBoxInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "CheckTablesBorder" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.CheckTablesBorder() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxFillRemoved" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TextBoxFillRemoved() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "isTableTextBold" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.isTableTextBold() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxText" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TextBoxText() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "AlignRight" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.AlignRight() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextFontSize" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TextBoxTextFontSize(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsDocTextItalic" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsDocTextItalic() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextFontName" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TextBoxTextFontName(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ISTextBoxFill" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ISTextBoxFill(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TextBoxTextColor(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapesGrouped" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), 0, pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapesGrouped() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextAlign" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.TextBoxTextAlign() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsExcelImported" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsExcelImported() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsCoverPage" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsCoverPage() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "GetPageBgColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSWrd.GetPageBgColor() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "insertheader" Then
+                                If dtStepInfo.Rows(intRow).Item("Answer_Value") = objMSWrd.insertheader() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeInFooter" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapeInFooter() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "DocMode" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.DocMode(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "CheckShapeType" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.CheckShapeType(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TableContent" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TableContent() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TableTextFontSize" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TableTextFontSize() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TableTextColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TableTextColor() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TableBkColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.TableBkColor() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "checkMailWizardStatus" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) > objMSWrd.getMailWizardStatus() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "previewLetters" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.getMailWizardStatus() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ListofRecipients" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ListofRecipients() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ListofAddressBlock" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ListofAddressBlock() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ISShapeFill" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ISShapeFill(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTableInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsTableInserted() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "RemoveAllTablesBorder" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.RemoveAllTablesBorder() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "CheckTablesBorderColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.CheckTablesBorderColor() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "CheckTablesBorder" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.CheckTablesBorder() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "isTableTextBold" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.isTableTextBold() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "AlignRight" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.AlignRight() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsDocTextItalic" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsDocTextItalic() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ISTextBoxFill" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.ISTextBoxFill(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapesGrouped" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), 0, dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSWrd.IsShapesGrouped() Then
                                     blAnswerStatus = False
                                 End If
                             End If
@@ -934,13 +934,13 @@ Public Class use_frmPerformPractical
 
                     Next
 
-                    If isdtStepFunctionParamInfo IsNot Nothing Then isdtStepFunctionParamInfo.Dispose()
-                    If psdtAnswerInfo IsNot Nothing Then psdtAnswerInfo.Dispose()
-                    If isdtStepFunctionInfo IsNot Nothing Then isdtStepFunctionInfo.Dispose()
-                    If pksdtStepInfo IsNot Nothing Then pksdtStepInfo.Dispose()
-                    If pudvSortedStepFunctionInfo IsNot Nothing Then pudvSortedStepFunctionInfo.Dispose()
-                    If iudtStepFunctionInfo IsNot Nothing Then iudtStepFunctionInfo.Dispose()
-                    If pudtStepInfo IsNot Nothing Then pudtStepInfo.Dispose()
+                    If dvParamValueInfo IsNot Nothing Then dvParamValueInfo.Dispose()
+                    If dtParamValueInfo IsNot Nothing Then dtParamValueInfo.Dispose()
+                    If dvFunctionInfo IsNot Nothing Then dvFunctionInfo.Dispose()
+                    If dtFunctionInfo IsNot Nothing Then dtFunctionInfo.Dispose()
+                    If dvSortedFunctionParamInfo IsNot Nothing Then dvSortedFunctionParamInfo.Dispose()
+                    If dtFunctionParamInfo IsNot Nothing Then dtFunctionParamInfo.Dispose()
+                    If dtStepInfo IsNot Nothing Then dtStepInfo.Dispose()
 
                 End If
 
@@ -968,151 +968,151 @@ Public Class use_frmPerformPractical
                 Return blAnswerStatus
             End If
             With useDataset
-                Dim pksdtStepInfo As Data.DataTable, isdtStepFunctionInfo As Data.DataView, iudtStepFunctionInfo As Data.DataTable
-                Dim pudvSortedStepFunctionInfo As Data.DataView, isdtStepFunctionParamInfo As Data.DataView, psdtAnswerInfo As Data.DataTable
+                Dim dtFunctionInfo As Data.DataTable, dvFunctionInfo As Data.DataView, dtFunctionParamInfo As Data.DataTable
+                Dim dvSortedFunctionParamInfo As Data.DataView, dvParamValueInfo As Data.DataView, dtParamValueInfo As Data.DataTable
                 ' Set to True on every call, so a failure from an earlier check does not carry
                 ' over.
                 blAnswerStatus = True
                 If .Tables(0).Rows.Count > 0 Then
-                    Dim pudtStepInfo As Data.DataTable = .Tables(3)
-                    Dim dtClone As Data.DataTable = pudtStepInfo.Clone()
+                    Dim dtStepInfo As Data.DataTable = .Tables(3)
+                    Dim dtClone As Data.DataTable = dtStepInfo.Clone()
                     dtClone.Columns("ANSWER_CODE").DataType = Type.GetType("System.Int32")
-                    For Each drStep As Data.DataRow In pudtStepInfo.Rows
+                    For Each drStep As Data.DataRow In dtStepInfo.Rows
                         dtClone.ImportRow(drStep)
                     Next
-                    pudtStepInfo.Dispose()
-                    pudtStepInfo = dtClone
+                    dtStepInfo.Dispose()
+                    dtStepInfo = dtClone
                     dtClone.Dispose()
                     'Here we will pick each step
-                    Dim dvStepInfo As Data.DataView = pudtStepInfo.DefaultView
+                    Dim dvStepInfo As Data.DataView = dtStepInfo.DefaultView
                     dvStepInfo.RowFilter = "STEPID=" & currentSkillStep.ToString()
                     dvStepInfo.Sort = "ANSWER_CODE"
-                    pudtStepInfo = dvStepInfo.ToTable()
-                    For intRow As Integer = 0 To pudtStepInfo.Rows.Count - 1
+                    dtStepInfo = dvStepInfo.ToTable()
+                    For intRow As Integer = 0 To dtStepInfo.Rows.Count - 1
 
                         strParameterValue = ""
-                        pksdtStepInfo = .Tables(1)
-                        isdtStepFunctionInfo = pksdtStepInfo.AsDataView
-                        isdtStepFunctionInfo.RowFilter = "FUNCTION_CODE=" + pudtStepInfo.Rows(intRow).Item("FUNCTION_CODE")
+                        dtFunctionInfo = .Tables(1)
+                        dvFunctionInfo = dtFunctionInfo.AsDataView
+                        dvFunctionInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE")
 
-                        If isdtStepFunctionInfo.Count > 0 Then
+                        If dvFunctionInfo.Count > 0 Then
 
-                            iudtStepFunctionInfo = .Tables(2)
-                            dtClone = iudtStepFunctionInfo.Clone()
+                            dtFunctionParamInfo = .Tables(2)
+                            dtClone = dtFunctionParamInfo.Clone()
                             dtClone.Columns("SERIALNO").DataType = Type.GetType("System.Int32")
                             dtClone.Columns("PARAMETER_CODE").DataType = Type.GetType("System.Int32")
-                            For Each drFunction As Data.DataRow In iudtStepFunctionInfo.Rows
+                            For Each drFunction As Data.DataRow In dtFunctionParamInfo.Rows
                                 dtClone.ImportRow(drFunction)
                             Next
-                            iudtStepFunctionInfo.Dispose()
-                            iudtStepFunctionInfo = dtClone
+                            dtFunctionParamInfo.Dispose()
+                            dtFunctionParamInfo = dtClone
                             dtClone.Dispose()
 
-                            pudvSortedStepFunctionInfo = iudtStepFunctionInfo.AsDataView
-                            pudvSortedStepFunctionInfo.RowFilter = "FUNCTION_CODE=" + isdtStepFunctionInfo(0)("FUNCTION_CODE")
-                            pudvSortedStepFunctionInfo.Sort = "SERIALNO, PARAMETER_CODE"
+                            dvSortedFunctionParamInfo = dtFunctionParamInfo.AsDataView
+                            dvSortedFunctionParamInfo.RowFilter = "FUNCTION_CODE=" + dvFunctionInfo(0)("FUNCTION_CODE")
+                            dvSortedFunctionParamInfo.Sort = "SERIALNO, PARAMETER_CODE"
 
-                            For indx As Integer = 0 To pudvSortedStepFunctionInfo.Count - 1
+                            For indx As Integer = 0 To dvSortedFunctionParamInfo.Count - 1
 
-                                psdtAnswerInfo = .Tables(4)
+                                dtParamValueInfo = .Tables(4)
 
-                                isdtStepFunctionParamInfo = psdtAnswerInfo.AsDataView()
-                                isdtStepFunctionParamInfo.RowFilter = "FUNCTION_CODE=" + pudtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + pudtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + pudtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString() + " and PARAMETER_CODE=" + pudvSortedStepFunctionInfo(indx).Item("PARAMETER_CODE").ToString()
+                                dvParamValueInfo = dtParamValueInfo.AsDataView()
+                                dvParamValueInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString() + " and PARAMETER_CODE=" + dvSortedFunctionParamInfo(indx).Item("PARAMETER_CODE").ToString()
 
-                                If isdtStepFunctionParamInfo.Count > 0 Then
-                                    strParameterValue = IIf(strParameterValue = "", isdtStepFunctionParamInfo(0)("PARAMETER_VALUE"), strParameterValue & "," & isdtStepFunctionParamInfo(0)("PARAMETER_VALUE"))
+                                If dvParamValueInfo.Count > 0 Then
+                                    strParameterValue = IIf(strParameterValue = "", dvParamValueInfo(0)("PARAMETER_VALUE"), strParameterValue & "," & dvParamValueInfo(0)("PARAMETER_VALUE"))
                                 End If
                             Next
-                            If isdtStepFunctionInfo(0).Item("Function_Name") = "GetCellcontent" Then
+                            If dvFunctionInfo(0).Item("Function_Name") = "GetCellcontent" Then
                                 ' Both sides are lower-cased here, so the cell text match ignores
                                 ' case. The other text branches lower-case only the stored answer.
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> LCase(objMSExcl.GetCellcontent()) Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> LCase(objMSExcl.GetCellcontent()) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextEntered" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsTextEntered() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextEntered" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsTextEntered() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsFontSizeChanged" Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsFontSizeChanged" Then
                                 ' The joined parameter must be a single integer. An empty value or
                                 ' several comma-joined values throws FormatException, which is
                                 ' shown, logged and rethrown.
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsFontSizeChanged(Integer.Parse(strParameterValue)) Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsFontSizeChanged(Integer.Parse(strParameterValue)) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsFontColorChanged" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsFontColorChanged(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsFontColorChanged" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsFontColorChanged(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsFontNameChanged" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsFontNameChanged(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsFontNameChanged" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsFontNameChanged(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsRowHeightChanged" Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsRowHeightChanged" Then
                                 ' CInt needs a single numeric parameter and rounds halves to even:
                                 ' "15.5" becomes 16 and "14.5" becomes 14.
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsRowHeightChanged(CInt(strParameterValue)) Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsRowHeightChanged(CInt(strParameterValue)) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsColumnWidthChanged" Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsColumnWidthChanged" Then
                                 ' CDbl reads the parameter using the current culture, so "8.43"
                                 ' means 8.43 only where "." is the decimal separator.
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsColumnWidthChanged(CDbl(strParameterValue)) Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsColumnWidthChanged(CDbl(strParameterValue)) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsCellMergedAndCenter" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsCellMergedAndCenter() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsCellMergedAndCenter" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsCellMergedAndCenter() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextAlignedCenter" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsTextAlignedCenter() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextAlignedCenter" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsTextAlignedCenter() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsCellBordered" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsCellBordered() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsCellBordered" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsCellBordered() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "BorderColorChanged" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.BorderColorChanged() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "BorderColorChanged" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.BorderColorChanged() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeInserted" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsShapeInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeInserted" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsShapeInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeOutLineRemoved" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsShapeOutLineRemoved() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeOutLineRemoved" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsShapeOutLineRemoved() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsCellShadingApplied" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsCellShadingApplied() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsCellShadingApplied" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsCellShadingApplied() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsPictureInserted" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsPictureInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsPictureInserted" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsPictureInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsPictureEffectInserted" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsPictureEffectInserted(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsPictureEffectInserted" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsPictureEffectInserted(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "SheetsCount" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) = objMSExcl.SheetsCount() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "SheetsCount" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) = objMSExcl.SheetsCount() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsDateInserted" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsDateInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsDateInserted" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsDateInserted() Then
                                     blAnswerStatus = False
                                 End If
                                 ' Stores the current format count as the baseline for a later
                                 ' IsCellFormatApplied check. With a baseline of 3, a later count
                                 ' of 4 passes and a count of 3 fails.
                                 previousCellFormatCount = objMSExcl.IsCellFormatApplied()
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsSheetRenamed" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsSheetRenamed() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsSheetRenamed" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsSheetRenamed() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsCellFormatApplied" Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsCellFormatApplied" Then
                                 ' Ignores Answer_Value. It passes only when the current format
                                 ' count is above the baseline stored by the last IsDateInserted
                                 ' check on this form. With no such check the baseline is 0, so any
@@ -1120,108 +1120,108 @@ Public Class use_frmPerformPractical
                                 If objMSExcl.IsCellFormatApplied() <= previousCellFormatCount Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsFormulaeUsed" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsFormulaeUsed() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsFormulaeUsed" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsFormulaeUsed() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ISConditionalFormatttingInserted" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.ISConditionalFormatttingInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ISConditionalFormatttingInserted" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.ISConditionalFormatttingInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ChartType" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.ChartType() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ChartType" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.ChartType() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ChartStyle" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) = objMSExcl.ChartStyle() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ChartStyle" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) = objMSExcl.ChartStyle() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ChartTitle" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) = LCase(objMSExcl.ChartTitle()) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ChartTitle" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) = LCase(objMSExcl.ChartTitle()) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ChartLegend" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) = objMSExcl.ChartLegend() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ChartLegend" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) = objMSExcl.ChartLegend() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsHyperLinkExists" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsHyperLinkExists() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsHyperLinkExists" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.IsHyperLinkExists() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "DisplayGridlines" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.DisplayGridlines() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "DisplayGridlines" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.DisplayGridlines() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ISListDataValidationInserted" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.ISListDataValidationInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ISListDataValidationInserted" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSExcl.ISListDataValidationInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "SheetTabColor" Then
-                                If pudtStepInfo.Rows(intRow).Item("Answer_Value") = objMSExcl.SheetTabColor() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "SheetTabColor" Then
+                                If dtStepInfo.Rows(intRow).Item("Answer_Value") = objMSExcl.SheetTabColor() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "PageSize" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSExcl.PageSize() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "PageSize" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSExcl.PageSize() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextWrapped" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextWrapped() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextWrapped" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextWrapped() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextBold" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextBold() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextBold" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextBold() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "CheckShapeStyle" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.CheckShapeStyle() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "CheckShapeStyle" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.CheckShapeStyle() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeEffectInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsShapeEffectInserted(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeEffectInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsShapeEffectInserted(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "CheckPictureBorder" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.CheckPictureBorder() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "CheckPictureBorder" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.CheckPictureBorder() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsWordArtInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsWordArtInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsWordArtInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsWordArtInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsGroupCreated" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsGroupCreated() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsGroupCreated" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsGroupCreated() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextBoxInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextBoxInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextBoxInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextBoxInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextBoxHavingText" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextBoxHavingText() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextBoxHavingText" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextBoxHavingText() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextFontChanged" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextFontChanged(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextFontChanged" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextFontChanged(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextFontSizeChanged" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextFontSizeChanged(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextFontSizeChanged" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextFontSizeChanged(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextAlignCentered" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextAlignCentered() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextAlignCentered" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextAlignCentered() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "RemoveTextBoxFill" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.RemoveTextBoxFill() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "RemoveTextBoxFill" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.RemoveTextBoxFill() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextBoxOutLineRemoved" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextBoxOutLineRemoved() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextBoxOutLineRemoved" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.IsTextBoxOutLineRemoved() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextBold" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.TextBoxTextBold() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextBold" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSExcl.TextBoxTextBold() Then
                                     blAnswerStatus = False
                                 End If
                             End If
@@ -1234,13 +1234,13 @@ Public Class use_frmPerformPractical
 
                     Next
 
-                    If isdtStepFunctionParamInfo IsNot Nothing Then isdtStepFunctionParamInfo.Dispose()
-                    If psdtAnswerInfo IsNot Nothing Then psdtAnswerInfo.Dispose()
-                    If isdtStepFunctionInfo IsNot Nothing Then isdtStepFunctionInfo.Dispose()
-                    If pksdtStepInfo IsNot Nothing Then pksdtStepInfo.Dispose()
-                    If pudvSortedStepFunctionInfo IsNot Nothing Then pudvSortedStepFunctionInfo.Dispose()
-                    If iudtStepFunctionInfo IsNot Nothing Then iudtStepFunctionInfo.Dispose()
-                    If pudtStepInfo IsNot Nothing Then pudtStepInfo.Dispose()
+                    If dvParamValueInfo IsNot Nothing Then dvParamValueInfo.Dispose()
+                    If dtParamValueInfo IsNot Nothing Then dtParamValueInfo.Dispose()
+                    If dvFunctionInfo IsNot Nothing Then dvFunctionInfo.Dispose()
+                    If dtFunctionInfo IsNot Nothing Then dtFunctionInfo.Dispose()
+                    If dvSortedFunctionParamInfo IsNot Nothing Then dvSortedFunctionParamInfo.Dispose()
+                    If dtFunctionParamInfo IsNot Nothing Then dtFunctionParamInfo.Dispose()
+                    If dtStepInfo IsNot Nothing Then dtStepInfo.Dispose()
 
                 End If
 
@@ -1271,292 +1271,292 @@ Public Class use_frmPerformPractical
             blAnswerStatus = True
             With useDataset
                 If .Tables(0).Rows.Count > 0 Then
-                    Dim pudtStepInfo As Data.DataTable = .Tables(3)
-                    Dim isdtStepFunctionParamInfo As Data.DataView, isdtStepFunctionInfo As Data.DataView
-                    Dim pksdtStepInfo As Data.DataTable, iudtStepFunctionInfo As Data.DataTable
-                    Dim pudvSortedStepFunctionInfo As Data.DataView
-                    Dim psdtAnswerInfo As Data.DataTable
-                    Dim dtClone As Data.DataTable = pudtStepInfo.Clone()
+                    Dim dtStepInfo As Data.DataTable = .Tables(3)
+                    Dim dvParamValueInfo As Data.DataView, dvFunctionInfo As Data.DataView
+                    Dim dtFunctionInfo As Data.DataTable, dtFunctionParamInfo As Data.DataTable
+                    Dim dvSortedFunctionParamInfo As Data.DataView
+                    Dim dtParamValueInfo As Data.DataTable
+                    Dim dtClone As Data.DataTable = dtStepInfo.Clone()
                     dtClone.Columns("ANSWER_CODE").DataType = Type.GetType("System.Int32")
-                    For Each drStep As Data.DataRow In pudtStepInfo.Rows
+                    For Each drStep As Data.DataRow In dtStepInfo.Rows
                         dtClone.ImportRow(drStep)
                     Next
-                    pudtStepInfo.Dispose()
-                    pudtStepInfo = dtClone
+                    dtStepInfo.Dispose()
+                    dtStepInfo = dtClone
                     dtClone.Dispose()
                     'Here we will pick each step
-                    Dim dvStepInfo As Data.DataView = pudtStepInfo.DefaultView
+                    Dim dvStepInfo As Data.DataView = dtStepInfo.DefaultView
                     dvStepInfo.RowFilter = "STEPID=" & currentSkillStep.ToString()
                     dvStepInfo.Sort = "ANSWER_CODE"
-                    pudtStepInfo = dvStepInfo.ToTable()
+                    dtStepInfo = dvStepInfo.ToTable()
                     ' The function list is taken once per call rather than once per answer row.
-                    pksdtStepInfo = .Tables(1)
-                    For intRow As Integer = 0 To pudtStepInfo.Rows.Count - 1
+                    dtFunctionInfo = .Tables(1)
+                    For intRow As Integer = 0 To dtStepInfo.Rows.Count - 1
                         strParameterValue = ""
-                        isdtStepFunctionInfo = pksdtStepInfo.AsDataView
-                        isdtStepFunctionInfo.RowFilter = "FUNCTION_CODE=" + pudtStepInfo.Rows(intRow).Item("FUNCTION_CODE")
-                        If isdtStepFunctionInfo.Count > 0 Then
+                        dvFunctionInfo = dtFunctionInfo.AsDataView
+                        dvFunctionInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE")
+                        If dvFunctionInfo.Count > 0 Then
 
-                            iudtStepFunctionInfo = .Tables(2)
-                            dtClone = iudtStepFunctionInfo.Clone()
+                            dtFunctionParamInfo = .Tables(2)
+                            dtClone = dtFunctionParamInfo.Clone()
                             dtClone.Columns("SERIALNO").DataType = Type.GetType("System.Int32")
                             dtClone.Columns("PARAMETER_CODE").DataType = Type.GetType("System.Int32")
-                            For Each drFunction As Data.DataRow In iudtStepFunctionInfo.Rows
+                            For Each drFunction As Data.DataRow In dtFunctionParamInfo.Rows
                                 dtClone.ImportRow(drFunction)
                             Next
-                            iudtStepFunctionInfo.Dispose()
-                            iudtStepFunctionInfo = dtClone
+                            dtFunctionParamInfo.Dispose()
+                            dtFunctionParamInfo = dtClone
                             dtClone.Dispose()
 
-                            pudvSortedStepFunctionInfo = iudtStepFunctionInfo.AsDataView
-                            pudvSortedStepFunctionInfo.RowFilter = "FUNCTION_CODE=" + isdtStepFunctionInfo(0)("FUNCTION_CODE")
-                            pudvSortedStepFunctionInfo.Sort = "SERIALNO, PARAMETER_CODE"
-                            psdtAnswerInfo = .Tables(4)
-                            Dim isdtAnswerInfo As Data.DataView = psdtAnswerInfo.DefaultView
-                            isdtAnswerInfo.RowFilter = "FUNCTION_CODE=" + pudtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + pudtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + pudtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString()
+                            dvSortedFunctionParamInfo = dtFunctionParamInfo.AsDataView
+                            dvSortedFunctionParamInfo.RowFilter = "FUNCTION_CODE=" + dvFunctionInfo(0)("FUNCTION_CODE")
+                            dvSortedFunctionParamInfo.Sort = "SERIALNO, PARAMETER_CODE"
+                            dtParamValueInfo = .Tables(4)
+                            Dim dvAnswerParamValueInfo As Data.DataView = dtParamValueInfo.DefaultView
+                            dvAnswerParamValueInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString()
 
-                            For indx As Integer = 0 To isdtAnswerInfo.Count - 1
-                                isdtStepFunctionParamInfo = psdtAnswerInfo.AsDataView
-                                isdtStepFunctionParamInfo.RowFilter = "FUNCTION_CODE=" + pudtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + pudtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + pudtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString() + " and PARAMETER_CODE=" + pudvSortedStepFunctionInfo(indx).Item("PARAMETER_CODE").ToString()
-                                If isdtStepFunctionParamInfo.Count > 0 Then
-                                    strParameterValue = IIf(strParameterValue = "", isdtStepFunctionParamInfo(0)("PARAMETER_VALUE"), strParameterValue & "," & isdtStepFunctionParamInfo(0)("PARAMETER_VALUE"))
+                            For indx As Integer = 0 To dvAnswerParamValueInfo.Count - 1
+                                dvParamValueInfo = dtParamValueInfo.AsDataView
+                                dvParamValueInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString() + " and PARAMETER_CODE=" + dvSortedFunctionParamInfo(indx).Item("PARAMETER_CODE").ToString()
+                                If dvParamValueInfo.Count > 0 Then
+                                    strParameterValue = IIf(strParameterValue = "", dvParamValueInfo(0)("PARAMETER_VALUE"), strParameterValue & "," & dvParamValueInfo(0)("PARAMETER_VALUE"))
                                 End If
                             Next
 
-                            If isdtStepFunctionInfo(0).Item("Function_Name") = "ViewMode" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ViewMode() Then
+                            If dvFunctionInfo(0).Item("Function_Name") = "ViewMode" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ViewMode() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsSlideSizeChanged" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSPPT.IsSlideSizeChanged().ToString() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsSlideSizeChanged" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) = objMSPPT.IsSlideSizeChanged().ToString() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsSlideShapeInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsSlideShapeInserted(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsSlideShapeInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsSlideShapeInserted(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeFlipVertical" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeFlipVertical(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeFlipVertical" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeFlipVertical(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsSlideNoShapeFill" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsSlideNoShapeFill(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsSlideNoShapeFill" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsSlideNoShapeFill(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "RemoveShapeOutline" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.RemoveShapeOutline(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "RemoveShapeOutline" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.RemoveShapeOutline(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsImageInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsImageInserted(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsImageInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsImageInserted(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ImageInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsImageInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ImageInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsImageInserted() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextBoxTextInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsTextBoxTextInserted(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextBoxTextInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsTextBoxTextInserted(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextAlignmentCenter" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxTextAlignmentCenter(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextAlignmentCenter" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxTextAlignmentCenter(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "SlideTextBoxTextColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideTextBoxTextColor(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "SlideTextBoxTextColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideTextBoxTextColor(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "SlideTextBoxFontSize" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideTextBoxFontSize(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "SlideTextBoxFontSize" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideTextBoxFontSize(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "SlideTextBoxFontFamily" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideTextBoxFontFamily(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "SlideTextBoxFontFamily" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideTextBoxFontFamily(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TotalPages" Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TotalPages" Then
                                 ' CByte limits the stored answer to whole numbers from 0 to 255. A
                                 ' larger or negative value throws OverflowException, and
                                 ' non-numeric text throws InvalidCastException. Either way the
                                 ' error is shown, logged and rethrown.
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", CByte(pudtStepInfo.Rows(intRow).Item("Answer_Value"))) >= objMSPPT.TotalPages() Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", CByte(dtStepInfo.Rows(intRow).Item("Answer_Value"))) >= objMSPPT.TotalPages() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "PageLayoutPPT" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.PageLayoutPPT(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "PageLayoutPPT" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.PageLayoutPPT(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsGradientStyle" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsGradientStyle() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsGradientStyle" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsGradientStyle() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxFontColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxFontColor(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxFontColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxFontColor(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeFillInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeFillInserted(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeOutlineRemove" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeOutlineRemove() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeFlip" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeFlip() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeEffect" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeEffect(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeTextBoxBold" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeTextBoxBold() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextEffect" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextEffect() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsBulletInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsBulletInserted() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "BulletColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.BulletColor(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsExcelSheetImported" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsExcelSheetImported() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsSmartArtInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsSmartArtInserted() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "PictureEffect" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.PictureEffect(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "InsertFooter" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.InsertFooter() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "AnimationEffect" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.AnimationEffect() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TransitionEffect" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TransitionEffect() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "GrayScaleView" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.GrayScaleView() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ViewSlideShow" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ViewSlideShow() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "SlideLayout" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideLayout(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "SlideBackground" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideBackground(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "InsertWordArt" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.InsertWordArt() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsImageBorder" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsImageBorder() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeInserted() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeGroupCount" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeGroupCount() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeRotation" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeRotation() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeTransparency" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeTransparency() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsShapeText" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeText() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeFontName" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeFontName(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeFontSize" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeFontSize(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextBoxInserted" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsTextBoxInserted() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsTextBoxText" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsTextBoxText() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextFontName" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxTextFontName(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextFontSize" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxTextFontSize(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsPageTransition" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsPageTransition() Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "TextBoxTextColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxTextColor(strParameterValue) Then
-                                    blAnswerStatus = False
-                                End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "ShapeTextColor" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeTextColor(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeFillInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeFillInserted(strParameterValue) Then
                                     blAnswerStatus = False
                                 End If
 
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "FooterText" Then
-                                If pudtStepInfo.Rows(intRow).Item("Answer_Value") = objMSPPT.FooterText(strParameterValue) Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeOutlineRemove" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeOutlineRemove() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "IsPictureInserted" Then
-                                If LCase(IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSPPT.IsPictureInserted() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeFlip" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeFlip() Then
                                     blAnswerStatus = False
                                 End If
-                            ElseIf isdtStepFunctionInfo(0).Item("Function_Name") = "InsertFooterAllSlide" Then
-                                If IIf(IsDBNull(pudtStepInfo.Rows(intRow).Item("Answer_Value")), "", pudtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.InsertFooterAllSlide() Then
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeEffect" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeEffect(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeTextBoxBold" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeTextBoxBold() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextEffect" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextEffect() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsBulletInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsBulletInserted() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "BulletColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.BulletColor(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsExcelSheetImported" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsExcelSheetImported() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsSmartArtInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsSmartArtInserted() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "PictureEffect" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.PictureEffect(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "InsertFooter" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.InsertFooter() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "AnimationEffect" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.AnimationEffect() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TransitionEffect" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TransitionEffect() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "GrayScaleView" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.GrayScaleView() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ViewSlideShow" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ViewSlideShow() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "SlideLayout" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideLayout(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "SlideBackground" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.SlideBackground(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "InsertWordArt" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.InsertWordArt() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsImageBorder" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsImageBorder() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeInserted() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeGroupCount" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeGroupCount() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeRotation" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeRotation() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeTransparency" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeTransparency() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsShapeText" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsShapeText() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeFontName" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeFontName(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeFontSize" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeFontSize(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextBoxInserted" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsTextBoxInserted() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsTextBoxText" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsTextBoxText() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextFontName" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxTextFontName(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextFontSize" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxTextFontSize(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsPageTransition" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.IsPageTransition() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "TextBoxTextColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.TextBoxTextColor(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "ShapeTextColor" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.ShapeTextColor(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "FooterText" Then
+                                If dtStepInfo.Rows(intRow).Item("Answer_Value") = objMSPPT.FooterText(strParameterValue) Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "IsPictureInserted" Then
+                                If LCase(IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value"))) <> objMSPPT.IsPictureInserted() Then
+                                    blAnswerStatus = False
+                                End If
+                            ElseIf dvFunctionInfo(0).Item("Function_Name") = "InsertFooterAllSlide" Then
+                                If IIf(IsDBNull(dtStepInfo.Rows(intRow).Item("Answer_Value")), "", dtStepInfo.Rows(intRow).Item("Answer_Value")) <> objMSPPT.InsertFooterAllSlide() Then
                                     blAnswerStatus = False
                                 End If
                             End If
                             If blAnswerStatus = False Then
-                                pudtStepInfo.Dispose()
+                                dtStepInfo.Dispose()
                                 Exit For
                             End If
                         End If
                         ' AsDataView builds a new view for every row, so each one is cleared and
                         ' disposed before the next row.
-                        isdtStepFunctionInfo.RowFilter = String.Empty
-                        isdtStepFunctionInfo.Dispose()
+                        dvFunctionInfo.RowFilter = String.Empty
+                        dvFunctionInfo.Dispose()
                     Next
-                    pudtStepInfo.Dispose()
+                    dtStepInfo.Dispose()
                 End If
                 .Dispose()
             End With
