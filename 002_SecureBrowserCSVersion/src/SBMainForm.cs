@@ -833,17 +833,17 @@ settingPnlConfirm.Visible = false;
         {
           if (this.WindowState == FormWindowState.Minimized)
            {
-               foreach (WatermarkForFullExamSystem fmrmsk in Program.WatermarkForms) 
+               foreach (WatermarkForFullExamSystem watermarkForm in Program.WatermarkForms) 
                {
-                  fmrmsk.Hide();
+                  watermarkForm.Hide();
                }
             
             }
             else
             {
-                foreach (WatermarkForFullExamSystem fmrmsk in Program.WatermarkForms) 
+                foreach (WatermarkForFullExamSystem watermarkForm in Program.WatermarkForms) 
                {
-                  fmrmsk.Show();
+                  watermarkForm.Show();
                }
             
             }
