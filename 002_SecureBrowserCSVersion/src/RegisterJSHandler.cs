@@ -204,7 +204,7 @@ namespace Secure_Browser_CS_Version
                 byte[] byteBuffer = new byte[1024];
                 long size = 0;
                 DateTime startTime = DateTime.Now;
-                for (int i = 0; size < 1048576; i++)
+                for (int i = 0; i < 1024; i++)
                 {
                     int read = streamResponse.Read(byteBuffer, 0, 1024);
                     if (read <= 0)
