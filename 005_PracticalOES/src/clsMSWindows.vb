@@ -149,6 +149,9 @@ Public Class clsMSWindows
 
         Catch ex As Exception
 
+            objLog.WriteToErrorLog("Function 'RemoveFileSecurity' :-" & Environment.NewLine & ex.Message, ex.StackTrace, "ERROR")
+            Throw
+
         End Try
 
     End Sub
@@ -382,7 +385,7 @@ Public Class clsMSWindows
             m_OldName = strNames(0)
             m_NewName = strNames(1)
 
-            FSO.DeleteFile(m_NewName, True)
+            If File.Exists(m_NewName) Then FSO.DeleteFile(m_NewName, True)
 
             If Dir(m_OldName, FileAttribute.Normal) <> "" And Dir(m_NewName, FileAttribute.Normal) = "" Then
 
@@ -514,7 +517,10 @@ Public Class clsMSWindows
 
                 Do While Not EOF(1)
 
-                    Dim strLine As String = Mid(m_Target, 1, Len(m_Target))
+                    Dim strData As String = Space(CInt(LOF(1)))
+                    FileGet(1, strData, -1, True)
+                    Dim strLine As String = ""
+                    If m_Target <> "" AndAlso InStr(1, strData, m_Target, CompareMethod.Text) > 0 Then strLine = m_Target
 
                     If strLine <> "" Then
 
@@ -774,6 +780,8 @@ Public Class clsMSWindows
             Dim strItems As Object = Split(m_File, ",")
             m_File = strItems(0)
             m_File = Mid(m_File, 1, 3) & g_strEnrolmentNo & Mid(m_File, 20, Len(m_File) - 19)
+            m_View = strItems(1)
+            lngView = GetFilesViewState(m_File)
 
             Dim blnResult As Boolean = False
 
@@ -784,7 +792,7 @@ Public Class clsMSWindows
 
             End If
 
-            If LCase(m_View) = 1 Then
+            If LCase(m_View) = LCase("Details") Then
 
                 If (lngView And ID_VIEW_DETAILS) <> 0 Then
                     blnResult = True
@@ -816,6 +824,7 @@ Public Class clsMSWindows
 
             End If
 
+            FilesView = blnResult
             lngView = CInt(blnResult)
             lngView = GetFilesViewState(m_File)
 
@@ -889,6 +898,7 @@ Public Class clsMSWindows
 
             Dim strReader As StreamReader = File.OpenText(m_File)
             strContent = strReader.ReadToEnd
+            strReader.Close()
             strContent = Replace(strContent, Environment.NewLine, "")
 
             If strContent = "" Or strContent = " " Then
@@ -928,13 +938,15 @@ Public Class clsMSWindows
             strString = strItems(1)
 
             strContent = ""
-            strReader = File.OpenText("c:\exam.rtf")
+            strReader = File.OpenText(m_File)
 
             Do While Not strReader.EndOfStream
 
                 strContent &= Trim(strReader.ReadLine)
 
             Loop
+
+            strReader.Close()
 
             If strContent = strString Then
 
@@ -1103,7 +1115,7 @@ Public Class clsMSWindows
 
     Function DateFormatPC() As Boolean 'checks system date 
 
-        Dim strDtFmt As String = UCase(My.Application.UICulture.DateTimeFormat.ShortDatePattern)
+        Dim strDtFmt As String = UCase(My.Application.Culture.DateTimeFormat.ShortDatePattern)
 
         Try
 
@@ -1662,6 +1674,7 @@ Public Class clsMSWindows
 
         keybd_event(VK_LWIN, 0, 0, 0)
         keybd_event(77, 0, 0, 0)
+        keybd_event(77, 0, KEYEVENTF_KEYUP, 0)
         keybd_event(VK_LWIN, 0, KEYEVENTF_KEYUP, 0)
 
     End Sub
