@@ -299,7 +299,11 @@ Partial Public Class frmPerformPractical
                 dsNew.Dispose()
                 ' The explorer window is opened on the candidate's temp folder, which is named
                 ' after the enrolment number.
+                Dim intReloadsBeforeOpen As Integer = intCountReloadPRQuestions
                 OpenFolder(Path.GetTempPath() & g_strEnrolmentNo)
+                If intCountReloadPRQuestions <> intReloadsBeforeOpen Then
+                    Return False
+                End If
                 objLog.WriteToErrorLog("OpenFolder executed successfully ", "", "LOG")
 
                 loading.Hide()
@@ -400,9 +404,9 @@ Partial Public Class frmPerformPractical
                 objItem.InvokeMethod("GetOwner", s)
                 Dim user_name As String = objItem("Name").ToString
                 User = s(0)
+                Domain = s(1)
                 If User = String.Empty Then
                     User = String.Empty
-                    Domain = s(1)
                 End If
                 If Domain = String.Empty Then Domain = String.Empty
                 Dim r(1) As String
