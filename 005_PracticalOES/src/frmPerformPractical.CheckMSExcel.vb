@@ -39,7 +39,7 @@ Partial Public Class frmPerformPractical
                 ' The key goes into the filter text without quotes, so it must be a value the
                 ' filter syntax reads as a literal, such as a number. DefaultView belongs to the
                 ' table, so this filter and sort stay on it after the method ends.
-                dvAnswers.RowFilter = "FKITEMLANGUAGEID=" + ds.Tables(0).Rows(0).Item("FKITEMLANGUAGEID")
+                dvAnswers.RowFilter = "FKITEMLANGUAGEID=" & ds.Tables(0).Rows(0).Item("FKITEMLANGUAGEID")
                 dvAnswers.Sort = "ANSWER_CODE"
                 dtAnswers = dvAnswers.ToTable()
                 For iAns = 0 To dtAnswers.Rows.Count - 1
