@@ -220,15 +220,15 @@ Public Class use_frmPRQuestionFooter
             Else
                 Label3.Text = Sec
             End If
-            ' Reaching zero seconds with minutes left rolls over in the same tick, so ":00" only
-            ' shows at the very end. For example, 05:01 ticks straight to 04:59.
-            If Sec = 0 Then
+            ' Zero seconds shows for one tick, and the next tick rolls over to the previous
+            ' minute. For example, 05:01 ticks to 05:00 and then to 04:59.
+            If Sec <= 0 Then
                 If Min = 0 Then
                     Timer1.Stop()
                     Timer1.Enabled = False
                     MessageBox.Show(Me, "Your Time is up.", "Time Up", MessageBoxButtons.OK)
                     use_frmPerformPractical.lblExit_Click(Nothing, e)
-                Else
+                ElseIf Sec < 0 Then
                     Min -= 1
                     If Min < 10 Then
                         Label1.Text = "0" & Min
@@ -257,6 +257,7 @@ Public Class use_frmPRQuestionFooter
                 frImg.Show()
                 frImg.BringToFront()
                 ' Image.FromFile keeps the file locked while the image is held.
+                If frImg.picImgFile.Image IsNot Nothing Then frImg.picImgFile.Image.Dispose()
                 frImg.picImgFile.Image = Image.FromFile(My.Application.Info.DirectoryPath & "\Files\xmlFiles\StepFiles\" & quesImage)
                 frImg.AxWindowsMediaPlayer1.Ctlcontrols.play()
             ElseIf pbImageToggle.Tag = "down" Then
