@@ -71,7 +71,7 @@ Partial Public Class frmPerformPractical
                             ' All four keys must match, so a value is taken only when it was
                             ' stored for this function, language, answer and parameter together.
                             ' These keys also go in unquoted.
-                            dv.RowFilter = "FUNCTION_CODE=" + dtAnswers.Rows(iAns).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtAnswers.Rows(iAns).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtAnswers.Rows(iAns).Item("ANSWER_CODE") + " and PARAMETER_CODE=" + dvParameter.Item(iPMST).Item("PARAMETER_CODE")
+                            dv.RowFilter = "FUNCTION_CODE=" & dtAnswers.Rows(iAns).Item("FUNCTION_CODE") & " and FKITEMLANGUAGEID=" & dtAnswers.Rows(iAns).Item("FKITEMLANGUAGEID") & " and ANSWER_CODE=" & dtAnswers.Rows(iAns).Item("ANSWER_CODE") & " and PARAMETER_CODE=" & dvParameter.Item(iPMST).Item("PARAMETER_CODE")
 
                             ' A parameter with no stored value is left out, not joined as an empty
                             ' slot. The joined string can then hold fewer entries than the

@@ -27,7 +27,7 @@ Partial Public Class frmPerformPractical
             If dsAnswer.Tables(0).Rows.Count > 0 Then
                 Dim dtMSOutlookCorrectAnswer As DataTable = dsAnswer.Tables(3)
                 Dim dvSoftware As DataView = dtMSOutlookCorrectAnswer.DefaultView
-                dvSoftware.RowFilter = "FKITEMLANGUAGEID=" + dsAnswer.Tables(0).Rows(0)("FKITEMLANGUAGEID")
+                dvSoftware.RowFilter = "FKITEMLANGUAGEID=" & dsAnswer.Tables(0).Rows(0)("FKITEMLANGUAGEID")
                 dvSoftware.Sort = "ANSWER_CODE"
                 dtMSOutlookCorrectAnswer = dvSoftware.ToTable()
 
@@ -45,7 +45,7 @@ Partial Public Class frmPerformPractical
                     For j As Integer = 0 To dvParamCode.Count - 1
                         dtAnswer = dsAnswer.Tables(4)
                         dvAnswer = dtAnswer.AsDataView()
-                        dvAnswer.RowFilter = "FUNCTION_CODE=" + dtMSOutlookCorrectAnswer.Rows(i)("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtMSOutlookCorrectAnswer.Rows(i)("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtMSOutlookCorrectAnswer.Rows(i)("ANSWER_CODE") + " and PARAMETER_CODE=" + dvParamCode(j)("PARAMETER_CODE")
+                        dvAnswer.RowFilter = "FUNCTION_CODE=" & dtMSOutlookCorrectAnswer.Rows(i)("FUNCTION_CODE") & " and FKITEMLANGUAGEID=" & dtMSOutlookCorrectAnswer.Rows(i)("FKITEMLANGUAGEID") & " and ANSWER_CODE=" & dtMSOutlookCorrectAnswer.Rows(i)("ANSWER_CODE") & " and PARAMETER_CODE=" & dvParamCode(j)("PARAMETER_CODE")
                         If dvAnswer.Count > 0 Then
                             ' Values are joined with commas in SERIALNO then PARAMETER_CODE order.
                             ' A parameter with no stored value is left out rather than kept as a

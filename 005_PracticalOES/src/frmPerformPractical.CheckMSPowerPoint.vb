@@ -38,7 +38,7 @@ Partial Public Class frmPerformPractical
                 ' Restricts the answer rows to the item language of the first row in table 0. The
                 ' value is inserted without quotes, so the filter reads it as a number and not as
                 ' a string literal.
-                dvF.RowFilter = "FKITEMLANGUAGEID=" + ds.Tables(0).Rows(0)("FKITEMLANGUAGEID")
+                dvF.RowFilter = "FKITEMLANGUAGEID=" & ds.Tables(0).Rows(0)("FKITEMLANGUAGEID")
                 dvF.Sort = "ANSWER_CODE"
                 dtF = dvF.ToTable()
 
@@ -72,9 +72,9 @@ Partial Public Class frmPerformPractical
                         Dim dvP1 As DataView = dtP1.DefaultView
                         ' Limits table 4 to the values stored for this answer. Function, language
                         ' and ANSWER_CODE must all match.
-                        dvP1.RowFilter = "FUNCTION_CODE=" + dtF.Rows(cp)("FUNCTION_CODE") +
-                                         " and FKITEMLANGUAGEID=" + dtF.Rows(cp)("FKITEMLANGUAGEID") +
-                                         " and ANSWER_CODE=" + dtF.Rows(cp)("ANSWER_CODE")
+                        dvP1.RowFilter = "FUNCTION_CODE=" & dtF.Rows(cp)("FUNCTION_CODE") &
+                                         " and FKITEMLANGUAGEID=" & dtF.Rows(cp)("FKITEMLANGUAGEID") &
+                                         " and ANSWER_CODE=" & dtF.Rows(cp)("ANSWER_CODE")
                         Dim dvP2 As DataView
 
                         For j = 0 To dvPa.Count - 1
@@ -83,10 +83,10 @@ Partial Public Class frmPerformPractical
                             ' Narrows the answer's values to the one parameter code at position j
                             ' in the definition order. Each value is therefore picked by
                             ' definition order, not by the order its row sits in table 4.
-                            dvP2.RowFilter = "FUNCTION_CODE=" + dtF.Rows(cp)("FUNCTION_CODE") +
-                                                                                     " and FKITEMLANGUAGEID=" + dtF.Rows(cp)("FKITEMLANGUAGEID") +
-                                                                                     " and ANSWER_CODE=" + dtF.Rows(cp)("ANSWER_CODE") +
-                                                                                     " and PARAMETER_CODE=" + dvPa(j)("PARAMETER_CODE")
+                            dvP2.RowFilter = "FUNCTION_CODE=" & dtF.Rows(cp)("FUNCTION_CODE") &
+                                                                                     " and FKITEMLANGUAGEID=" & dtF.Rows(cp)("FKITEMLANGUAGEID") &
+                                                                                     " and ANSWER_CODE=" & dtF.Rows(cp)("ANSWER_CODE") &
+                                                                                     " and PARAMETER_CODE=" & dvPa(j)("PARAMETER_CODE")
 
                             ' A parameter with no stored value adds nothing to sval.
                             If dvP2.Count > 0 Then

@@ -47,7 +47,7 @@ Partial Public Class frmPerformPractical
                 dt3 = dstAnswer.Tables(3)
                 view3 = dt3.DefaultView
                 ' Only the language ID from the first row of Tables(0) goes into this filter.
-                view3.RowFilter = "FKITEMLANGUAGEID=" + dstAnswer.Tables(0).Rows(0).Item("FKITEMLANGUAGEID")
+                view3.RowFilter = "FKITEMLANGUAGEID=" & dstAnswer.Tables(0).Rows(0).Item("FKITEMLANGUAGEID")
                 view3.Sort = "ANSWER_CODE"
                 dt3 = view3.ToTable()
                 With dt3
@@ -83,7 +83,7 @@ Partial Public Class frmPerformPractical
                                 ' particular answer, so two answers using the same function can
                                 ' supply different parameter values. Only the first matching row
                                 ' is used.
-                                view4.RowFilter = "FUNCTION_CODE=" + .Rows(k).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + .Rows(k).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + .Rows(k).Item("ANSWER_CODE") + " and PARAMETER_CODE=" + view2.Item(j).Item("PARAMETER_CODE")
+                                view4.RowFilter = "FUNCTION_CODE=" & .Rows(k).Item("FUNCTION_CODE") & " and FKITEMLANGUAGEID=" & .Rows(k).Item("FKITEMLANGUAGEID") & " and ANSWER_CODE=" & .Rows(k).Item("ANSWER_CODE") & " and PARAMETER_CODE=" & view2.Item(j).Item("PARAMETER_CODE")
                                 If view4.Count > 0 Then
                                     ' Parameter values are joined with commas, in SERIALNO then
                                     ' PARAMETER_CODE order, and handed over as one string, so each

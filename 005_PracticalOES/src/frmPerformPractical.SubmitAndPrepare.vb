@@ -218,7 +218,7 @@ Partial Public Class frmPerformPractical
 
                             strDView = strViewName.AsDataView()
 
-                            strDView.RowFilter = "TEST_CODE=" + dsNew.Tables(0).Rows(intRow)("TEST_CODE") + " and FUNCTION_CODE=" + dsNew.Tables(0).Rows(intRow)("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dsNew.Tables(0).Rows(intRow)("FKITEMLANGUAGEID") + " and PARAMETER_CODE=" + PreLoadDataView(i)("PARAMETER_CODE")
+                            strDView.RowFilter = "TEST_CODE=" & dsNew.Tables(0).Rows(intRow)("TEST_CODE") & " and FUNCTION_CODE=" & dsNew.Tables(0).Rows(intRow)("FUNCTION_CODE") & " and FKITEMLANGUAGEID=" & dsNew.Tables(0).Rows(intRow)("FKITEMLANGUAGEID") & " and PARAMETER_CODE=" & PreLoadDataView(i)("PARAMETER_CODE")
                             If strDView.Count > 0 Then
                                 strParameterValue = IIf(strParameterValue = "", strDView(0)("PARAMETER_VALUE"), strParameterValue & "," & strDView(0)("PARAMETER_VALUE"))
                             End If
