@@ -616,11 +616,10 @@ namespace PracticalOES
                         strProcessName = Conversions.ToString(objMngntObject["Name"]);
 
                         User = args[0];
-                        // Domain is taken from GetOwner only when the user comes back empty.
+                        Domain = args[1];
                         if (Operators.CompareString(User, string.Empty, false) == 0)
                         {
                             User = string.Empty;
-                            Domain = args[1];
                         }
 
                         if (Operators.CompareString(Domain, string.Empty, false) == 0)

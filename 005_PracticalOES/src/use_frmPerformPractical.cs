@@ -477,11 +477,10 @@ namespace PracticalOES
                     Process.InvokeMethod("GetOwner", (object[])OwnerInfo);
                     pname = Process["Name"].ToString();
                     User = OwnerInfo[0];
+                    Domain = OwnerInfo[1];
                     if (User == String.Empty)
                     {
                         User = String.Empty;
-
-                        Domain = OwnerInfo[1];
                     }
                     if (Domain == String.Empty) Domain = String.Empty;
                     String[] sidInfo = new string[2];

@@ -407,9 +407,9 @@ Public Class use_frmPerformPractical
                 disk.InvokeMethod("GetOwner", CType(owner, Object()))
                 disk("Name").ToString()
                 User = owner(0)
+                Domain = owner(1)
                 If User = String.Empty Then
                     User = String.Empty
-                    Domain = owner(1)
                 End If
                 If Domain = String.Empty Then
                     Domain = String.Empty
