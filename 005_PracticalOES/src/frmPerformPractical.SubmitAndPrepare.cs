@@ -453,9 +453,13 @@ namespace PracticalOES
 
                     // Open Common Folder  - Enrolment destination Folder
 
+                    int intReloadsBeforeOpen = modDeclarations.intCountReloadPRQuestions;
                     OpenFolder(System.IO.Path.GetTempPath() + modDeclarations.g_strEnrolmentNo);
-                    // OpenFolder handles its own errors, so this log line is written even when
-                    // opening the folder failed.
+                    if (modDeclarations.intCountReloadPRQuestions != intReloadsBeforeOpen)
+                    {
+                        returnValue = false;
+                        return returnValue;
+                    }
                     this.objLog.WriteToErrorLog("OpenFolder executed successfully ", "", "LOG");
                     My.MyProject.Forms.loading.Hide();
                 }

@@ -294,10 +294,9 @@ namespace PracticalOES
                 }
 
 
-                // When seconds reach 0 with minutes left, the minute is taken in the same tick and
-                // the seconds reset to 59. For example, 05:01 becomes 04:59, and ":00" is only
-                // seen at 00:00.
-                if ((intSeconds == 0))
+                // Zero seconds shows for one tick, and the next tick takes the minute and resets
+                // the seconds to 59. For example, 05:01 becomes 05:00 and then 04:59.
+                if ((intSeconds <= 0))
                 {
                     // At 00:00 the timer stops before the message box. This keeps further ticks
                     // from firing while the dialog is open.
@@ -309,7 +308,7 @@ namespace PracticalOES
                         use_frmPerformPractical.lblExit_Click(null, e);
 
                     }
-                    else
+                    else if (intSeconds < 0)
                     {
                         intMinutes = (short)(intMinutes - 1);
                         if (intMinutes < 10) Label1.Text = "0" + Conversions.ToString((int)intMinutes);
@@ -353,6 +352,7 @@ namespace PracticalOES
                     frImg.BringToFront();
 
                     // Set the image source
+                    if (frImg.picImgFile.Image != null) frImg.picImgFile.Image.Dispose();
                     frImg.picImgFile.Image = Image.FromFile(My.MyProject.Application.Info.DirectoryPath + "\\Files\\xmlFiles\\StepFiles\\" + quesImage);
                     frImg.AxWindowsMediaPlayer1.Ctlcontrols.play();
 
