@@ -53,6 +53,20 @@ Public Class GuidedPracticeTests
         Assert.Matches("^" & EraReturnUrl & "\?csid=cs_word&csstatus=True&tspent=\d+&" & Parameters & "$", url)
     End Sub
 
+    <Fact>
+    Public Sub TheCountdownShowsTheZeroSecondOfEachMinute()
+        Practise("cs_word", "use", Sub(bar, footer)
+                                       Dim minutes = Find(footer, "Label1")
+                                       Dim seconds = Find(footer, "Label3")
+                                       minutes.Text = "01"
+                                       seconds.Text = "01"
+                                       Assert.True(WaitFor(Function() seconds.Text <> "01"))
+                                       Assert.Equal("01:00", minutes.Text & ":" & seconds.Text)
+                                       Assert.True(WaitFor(Function() seconds.Text <> "00"))
+                                       Assert.Equal("00:59", minutes.Text & ":" & seconds.Text)
+                                   End Sub)
+    End Sub
+
     ''' <summary>
     ''' The candidate's work for a step of a case study, done in the Office application the practical opened.
     ''' </summary>
