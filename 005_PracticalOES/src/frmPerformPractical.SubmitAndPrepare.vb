@@ -402,7 +402,7 @@ Partial Public Class frmPerformPractical
                 Dim s(2) As String
 
                 objItem.InvokeMethod("GetOwner", s)
-                Dim user_name As String = objItem("Name").ToString
+                Dim processName As String = objItem("Name").ToString
                 User = s(0)
                 Domain = s(1)
                 If User = String.Empty Then

@@ -400,12 +400,12 @@ Public Class use_frmPerformPractical
                 Return "No ID FOUND"
             End If
             ' A process ID matches at most one process, so the first object returns straight away.
-            For Each disk As ManagementObject In processSearch.[Get]()
+            For Each processItem As ManagementObject In processSearch.[Get]()
                 Dim owner = New String(2) {}
                 ' WMI fills the passed array in place: element 0 receives the user name and
                 ' element 1 the domain.
-                disk.InvokeMethod("GetOwner", CType(owner, Object()))
-                disk("Name").ToString()
+                processItem.InvokeMethod("GetOwner", CType(owner, Object()))
+                processItem("Name").ToString()
                 User = owner(0)
                 Domain = owner(1)
                 If User = String.Empty Then
@@ -416,7 +416,7 @@ Public Class use_frmPerformPractical
                 End If
                 Dim sid = New String(1) {}
                 ' GetOwnerSid writes the SID string into element 0.
-                disk.InvokeMethod("GetOwnerSid", CType(sid, Object()))
+                processItem.InvokeMethod("GetOwnerSid", CType(sid, Object()))
                 sidString = sid(0)
                 Return sidString
             Next
@@ -436,9 +436,9 @@ Public Class use_frmPerformPractical
         Dim processSearch = New ManagementObjectSearcher(processQuery)
         If processSearch.[Get].Count = 0 Then Return Nothing
         Try
-            For Each disk As ManagementObject In processSearch.[Get]()
+            For Each processItem As ManagementObject In processSearch.[Get]()
                 Dim owner = New String(1) {}
-                disk.InvokeMethod("GetOwner", CType(owner, Object()))
+                processItem.InvokeMethod("GetOwner", CType(owner, Object()))
                 Return owner(0)
             Next
         Catch ex As Exception
