@@ -825,8 +825,6 @@ Public Class clsMSWindows
             End If
 
             FilesView = blnResult
-            lngView = CInt(blnResult)
-            lngView = GetFilesViewState(m_File)
 
         Catch ex As Exception
 
