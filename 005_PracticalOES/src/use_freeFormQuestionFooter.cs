@@ -82,7 +82,7 @@ namespace PracticalOES
                         modDeclarations.finalOutputImg = modDeclarations.destFilePath + "thb_" + modDeclarations.destFileName + ".jpg";
                         screenShot.Save(modDeclarations.finalOutputImg);
                         //End Specific  
-                        frmMsg = new use_frmSuccess(true, blAnswerStatus, intExamFormHeight, intExamFormWidth, ApplicationCloser.Instance.OpeningForm.Left != 0, ApplicationCloser.Instance.OpeningForm.Top, (int)modDeclarations.currentSkillStep, this);
+                        frmMsg = new use_frmSuccess(true, blAnswerStatus, intExamFormHeight, intExamFormWidth, ApplicationCloser.Instance.OpeningForm.Left, ApplicationCloser.Instance.OpeningForm.Top, (int)modDeclarations.currentSkillStep, this);
                         frmMsg.Show();
                         frmMsg.TopMost = true;
                     }

@@ -102,7 +102,7 @@ Public Class use_freeFormQuestionFooter
                     finalOutputImg = destFilePath & "thb_" & destFileName & ".jpg"
                     img.Save(finalOutputImg, Imaging.ImageFormat.Jpeg)
 
-                    frmMsg = New use_frmSuccess(True, blAnswerStatus, intExamFormHeight, intExamFormWidth, Not ApplicationCloser.Instance.OpeningForm.Left = 0, ApplicationCloser.Instance.OpeningForm.Top, currentSkillStep, Me)
+                    frmMsg = New use_frmSuccess(True, blAnswerStatus, intExamFormHeight, intExamFormWidth, ApplicationCloser.Instance.OpeningForm.Left, ApplicationCloser.Instance.OpeningForm.Top, currentSkillStep, Me)
                     frmMsg.Show()
                     frmMsg.TopMost = True
                 End If

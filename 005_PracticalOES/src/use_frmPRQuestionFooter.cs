@@ -172,7 +172,7 @@ namespace PracticalOES
                                 fullImage.Save(modDeclarations.finalOutputImg);
 
                             }
-                            frmMsg = new use_frmSuccess(skills, isLastStep, blAnswerStatus, intExamFormHeight, intExamFormWidth, ApplicationCloser.Instance.OpeningForm.Left != 0, ApplicationCloser.Instance.OpeningForm.Top, (int)modDeclarations.currentSkillStep, this);
+                            frmMsg = new use_frmSuccess(skills, isLastStep, blAnswerStatus, intExamFormHeight, intExamFormWidth, ApplicationCloser.Instance.OpeningForm.Left, ApplicationCloser.Instance.OpeningForm.Top, (int)modDeclarations.currentSkillStep, this);
                             frmMsg.Show();
                             frmMsg.TopMost = true;
                     }

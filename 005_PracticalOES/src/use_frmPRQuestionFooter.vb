@@ -125,9 +125,9 @@ Public Class use_frmPRQuestionFooter
 
                         End If
 
-                        ' The fifth argument is True when the opening form's left edge is not at
-                        ' 0.
-                        frmMsg = New use_frmSuccess(skills, isLastStep, blAnswerStatus, intExamFormHeight, intExamFormWidth, Not ApplicationCloser.Instance.OpeningForm.Left = 0, _
+                        ' The sixth argument is the opening form's left edge, which the pop-up is
+                        ' centred from.
+                        frmMsg = New use_frmSuccess(skills, isLastStep, blAnswerStatus, intExamFormHeight, intExamFormWidth, ApplicationCloser.Instance.OpeningForm.Left, _
                             ApplicationCloser.Instance.OpeningForm.Top, currentSkillStep, Me)
                         frmMsg.Show()
                         frmMsg.TopMost = True

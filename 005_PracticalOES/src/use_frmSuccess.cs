@@ -239,7 +239,7 @@ namespace PracticalOES
         private bool ls;
         private string skills;
 
-        public use_frmSuccess(string skillsinStep, bool lastStep, bool blAnswerStatus, int intExHeight, int intExWidth, bool intleft, int inttop, int skil, use_frmPRQuestionFooter frmPRQFooter)
+        public use_frmSuccess(string skillsinStep, bool lastStep, bool blAnswerStatus, int intExHeight, int intExWidth, int intleft, int inttop, int skil, use_frmPRQuestionFooter frmPRQFooter)
         {
             Load += frmMessage_Load;
             FormClosing += use_frmSuccess_FormClosing;
@@ -249,14 +249,14 @@ namespace PracticalOES
             InitializeComponent();
             intExamFormHeight = intExHeight;
             intExamFormWidth = intExWidth;
-            intExLeft = (intleft ? -1 : 0);
+            intExLeft = intleft;
             intExTop = inttop;
             frmpqf = frmPRQFooter;
             skills = skillsinStep;
             y = frmpqf.Bottom;
         }
 
-        public use_frmSuccess(bool lastStep, bool blAnswerStatus, int intExHeight, int intExWidth, bool intleft, int inttop, int skil, use_freeFormQuestionFooter frmFFQFooter)
+        public use_frmSuccess(bool lastStep, bool blAnswerStatus, int intExHeight, int intExWidth, int intleft, int inttop, int skil, use_freeFormQuestionFooter frmFFQFooter)
         {
             Load += frmMessage_Load;
             FormClosing += use_frmSuccess_FormClosing;
@@ -266,7 +266,7 @@ namespace PracticalOES
             InitializeComponent();
             intExamFormHeight = intExHeight;
             intExamFormWidth = intExWidth;
-            intExLeft = (intleft ? -1 : 0);
+            intExLeft = intleft;
             intExTop = inttop;
             frmffqf = frmFFQFooter;
             y = frmffqf.Bottom;

@@ -23,7 +23,7 @@ Public Class use_frmSuccess
     ''' Called for a stepped question footer. The pop-up's starting top edge is the footer's bottom,
     ''' so it rises from just below the footer.
     ''' </summary>
-    Public Sub New(skillsinStep As String, lastStep As Boolean, blAnswerStatus As Boolean, ByVal intExHeight As Integer, ByVal intExWidth As Integer, ByVal intleft As Boolean, ByVal inttop As Integer, skil As Integer, frmPRQFooter As use_frmPRQuestionFooter)
+    Public Sub New(skillsinStep As String, lastStep As Boolean, blAnswerStatus As Boolean, ByVal intExHeight As Integer, ByVal intExWidth As Integer, ByVal intleft As Integer, ByVal inttop As Integer, skil As Integer, frmPRQFooter As use_frmPRQuestionFooter)
 
         ls = lastStep
         ' This call is required by the designer.
@@ -44,7 +44,7 @@ Public Class use_frmSuccess
     ''' Free-form footer variant. The skills text is not set here, and frmpqf stays Nothing, which
     ''' Load uses to pick the folio message.
     ''' </summary>
-    Public Sub New(lastStep As Boolean, blAnswerStatus As Boolean, ByVal intExHeight As Integer, ByVal intExWidth As Integer, ByVal intleft As Boolean, ByVal inttop As Integer, skil As Integer, frmFFQFooter As use_freeFormQuestionFooter)
+    Public Sub New(lastStep As Boolean, blAnswerStatus As Boolean, ByVal intExHeight As Integer, ByVal intExWidth As Integer, ByVal intleft As Integer, ByVal inttop As Integer, skil As Integer, frmFFQFooter As use_freeFormQuestionFooter)
 
         ls = lastStep
         ' This call is required by the designer.

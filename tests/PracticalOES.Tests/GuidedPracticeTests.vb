@@ -24,7 +24,9 @@ Public Class GuidedPracticeTests
                                                  Click(Application.OpenForms.OfType(Of use_frmFailure)().Single(), "Button1")
                                                  DoStep(caseStudy, 1)
                                                  Click(footer, "btnNext")
-                                                 Assert.Single(Application.OpenForms.OfType(Of use_frmSuccess)())
+                                                 ' The success pop-up is centred over the host's form.
+                                                 Dim success = Application.OpenForms.OfType(Of use_frmSuccess)().Single()
+                                                 Assert.Equal(100 + (1024 - success.Width) \ 2, success.Left)
                                                  Assert.Equal("Step 2 of 2", Find(footer, "lblStep").Text)
                                                  Assert.Equal("Submit", Find(footer, "btnNext").Text)
                                              End Sub)
@@ -111,7 +113,7 @@ Public Class GuidedPracticeTests
                               {"finalansStatus", False}, {"clicked", False}}
                               GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(value.Key).SetValue(Nothing, value.Value)
                           Next
-                          Dim host As New Form With {.Width = 1024, .Height = 700}
+                          Dim host As New Form With {.StartPosition = FormStartPosition.Manual, .Left = 100, .Width = 1024, .Height = 700}
                           host.Show()
                           ApplicationCloser.Instance.OpeningForm = host
                           ApplicationCloser.Instance.AppInfo = ExamClientStandIn.AppInfo
