@@ -321,12 +321,11 @@ namespace PracticalOES
                 fFolder = objNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderTasks);
 
 
-            Outlook.TaskItem Item = null;
+            dynamic Item = null;
             for (int i = 1, loopTo = fFolder.Items.Count; i <= loopTo; i++)
             {
-                // Every item in the chosen folder is cast to TaskItem, so this only works on
-                // folders that hold tasks.
-                Item = (Outlook.TaskItem)fFolder.Items[i];
+                // The item is read late-bound, so every kind of item in the folder is looked up.
+                Item = fFolder.Items[i];
                 if (Operators.CompareString(Strings.LCase(Item.Subject), Strings.LCase(m_Subject), false) == 0)
                 {
                     for (int j = 0, loopTo1 = checked(Item.ItemProperties.Count - 1); j <= loopTo1; j++)
@@ -577,7 +576,7 @@ namespace PracticalOES
                                 // of day. DueDate goes through ToString, which keeps the time. A
                                 // DueDate with a time part equals m_Value only when m_Value
                                 // carries the same time.
-                                if (DateTime.Compare(Conversions.ToDate(Item.StartDate.ToShortDateString()), Conversions.ToDate(m_Value)) == 0 || DateTime.Compare(Conversions.ToDate(Item.DueDate.ToString()), Conversions.ToDate(m_Value)) == 0)
+                                if ((Operators.CompareString(Item.ItemProperties[j].Name, "StartDate", false) == 0 && DateTime.Compare(Conversions.ToDate(Item.StartDate.ToShortDateString()), Conversions.ToDate(m_Value)) == 0) || (Operators.CompareString(Item.ItemProperties[j].Name, "DueDate", false) == 0 && DateTime.Compare(Conversions.ToDate(Item.DueDate.ToString()), Conversions.ToDate(m_Value)) == 0))
                                 {
                                     // Save writes the existing item back unchanged. The return
                                     // value 1 only reports that the item was found and the

@@ -278,7 +278,7 @@ Public Class clsMSOutlook
         Dim i As Integer
         Dim j As Integer
         Dim outlookFolder As Outlook.MAPIFolder
-        Dim outlookTask As Outlook.TaskItem
+        Dim outlookTask As Object
         Dim arrValue As Object = Split(m_String, ",")
         m_folder = arrValue(0)
         m_subject = arrValue(1)
@@ -576,8 +576,8 @@ Public Class clsMSOutlook
                         ' date format; text that is not a date throws.
                         If outlookTask.ItemProperties(j).Name = "StartDate" Or outlookTask.ItemProperties(j).Name = "DueDate" Then
                             'Compare date for Start / Due Date
-                            If Date.Compare(CDate(outlookTask.StartDate.ToShortDateString), CDate(m_value)) = 0 Or _
-                                Date.Compare(CDate(outlookTask.DueDate.ToString), CDate(m_value)) = 0 Then
+                            If (outlookTask.ItemProperties(j).Name = "StartDate" And Date.Compare(CDate(outlookTask.StartDate.ToShortDateString), CDate(m_value)) = 0) Or _
+                                (outlookTask.ItemProperties(j).Name = "DueDate" And Date.Compare(CDate(outlookTask.DueDate.ToString), CDate(m_value)) = 0) Then
                                 outlookTask.Save()
                                 Return 1
                             End If

@@ -4132,9 +4132,7 @@ namespace PracticalOES
                     while (enumerator.MoveNext())
                     {
                         Microsoft.Office.Interop.PowerPoint.Shape shape = (Microsoft.Office.Interop.PowerPoint.Shape)enumerator.Current;
-                        // If TextRange has no Size member of its own, the late-bound read throws
-                        // and the exception goes to the caller.
-                        if (shape.TextFrame.TextRange.Count > 0 && Operators.ConditionalCompareObjectNotEqual(NewLateBinding.LateGet((object)shape.TextFrame.TextRange, (Type)null, "Size", new object[0], (string[])null, (Type[])null, (bool[])null), (object)Microsoft.VisualBasic.CompilerServices.Conversions.ToInteger(NewLateBinding.LateIndexGet(parts, new object[1] { (object)1 }, (string[])null)), false))
+                        if (shape.TextFrame.TextRange.Count > 0 && Operators.ConditionalCompareObjectNotEqual(NewLateBinding.LateGet((object)shape.TextFrame.TextRange.Font, (Type)null, "Size", new object[0], (string[])null, (Type[])null, (bool[])null), (object)Microsoft.VisualBasic.CompilerServices.Conversions.ToInteger(NewLateBinding.LateIndexGet(parts, new object[1] { (object)1 }, (string[])null)), false))
                         {
                             return true;
                         }

@@ -2403,7 +2403,7 @@ Err_Renamed:
 
             For Each _shape As Microsoft.Office.Interop.PowerPoint.Shape In _slide.Shapes
                 If _shape.TextFrame.TextRange.Count > 0 Then
-                    If CObj(_shape.TextFrame.TextRange).Size <> CInt(slideNoValue(1)) Then
+                    If _shape.TextFrame.TextRange.Font.Size <> CInt(slideNoValue(1)) Then
                         Return True
                     End If
                 End If

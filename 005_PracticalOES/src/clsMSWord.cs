@@ -3948,7 +3948,7 @@ namespace PracticalOES
 			{
 				string header;
 				header = modDeclarations.interop_MSWord.ActiveDocument.Sections[1].Headers[Word.WdHeaderFooterIndex.wdHeaderFooterPrimary].Range.Text;
-				if (!string.IsNullOrEmpty(header))
+				if (!string.IsNullOrEmpty(header.TrimEnd('\r')))
 					return true;
 				return false;
 			}

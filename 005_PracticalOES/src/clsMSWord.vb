@@ -2473,7 +2473,7 @@ Public Class clsMSWord
     End Function
     Public Function IsTextInHeader() As Boolean
         Try
-            If Not String.IsNullOrEmpty(interop_MSWord.ActiveDocument.Sections(1).Headers(Word.WdHeaderFooterIndex.wdHeaderFooterPrimary).Range.Text) Then
+            If Not String.IsNullOrEmpty(interop_MSWord.ActiveDocument.Sections(1).Headers(Word.WdHeaderFooterIndex.wdHeaderFooterPrimary).Range.Text.TrimEnd(Chr(13))) Then
                 Return True
             Else
                 Return False
