@@ -1437,16 +1437,15 @@ namespace PracticalOES
                             Parameter_View_Selected.RowFilter = "FUNCTION_CODE=" + Function_View_Selected[0]["FUNCTION_CODE"];
                             Parameter_View_Selected.Sort = "SERIALNO, PARAMETER_CODE";
 
-                            // Queks_View sets how many parameter slots are read: one for each
-                            // stored answer-value row of this answer. The values themselves are
-                            // still taken in Parameter_View_Selected order.
+                            // One slot is read for each of the function's parameters, in
+                            // Parameter_View_Selected order.
                             Queks_Table = useDatasetLocal.Tables[4];
                             Queks_View = Queks_Table.DefaultView;
                             Queks_View.RowFilter = "FUNCTION_CODE=" + answerRow["FUNCTION_CODE"]
                                      + " and FKITEMLANGUAGEID=" + answerRow["FKITEMLANGUAGEID"]
                                      + " and ANSWER_CODE=" + answerRow["ANSWER_CODE"].ToString();
 
-                            for (int intPar = 0, loopTo1 = checked(Queks_View.Count - 1); intPar <= loopTo1; intPar = checked(intPar + 1))
+                            for (int intPar = 0, loopTo1 = checked(Parameter_View_Selected.Count - 1); intPar <= loopTo1; intPar = checked(intPar + 1))
                             {
                                 DataTable Answer_Table = Queks_Table;
                                 DataView Answer_View = Answer_Table.AsDataView();

@@ -1315,7 +1315,7 @@ Public Class use_frmPerformPractical
                             Dim dvAnswerParamValueInfo As Data.DataView = dtParamValueInfo.DefaultView
                             dvAnswerParamValueInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString()
 
-                            For indx As Integer = 0 To dvAnswerParamValueInfo.Count - 1
+                            For indx As Integer = 0 To dvSortedFunctionParamInfo.Count - 1
                                 dvParamValueInfo = dtParamValueInfo.AsDataView
                                 dvParamValueInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString() + " and PARAMETER_CODE=" + dvSortedFunctionParamInfo(indx).Item("PARAMETER_CODE").ToString()
                                 If dvParamValueInfo.Count > 0 Then
