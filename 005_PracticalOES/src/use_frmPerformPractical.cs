@@ -1384,7 +1384,6 @@ namespace PracticalOES
             DataTable FunctionTable_orig, Parameter_Table_orig;
             DataView Parameter_View_Selected;
             DataTable Queks_Table;
-            DataView Queks_View;
             try
             {
                 strParamValue = "";
@@ -1440,10 +1439,6 @@ namespace PracticalOES
                             // One slot is read for each of the function's parameters, in
                             // Parameter_View_Selected order.
                             Queks_Table = useDatasetLocal.Tables[4];
-                            Queks_View = Queks_Table.DefaultView;
-                            Queks_View.RowFilter = "FUNCTION_CODE=" + answerRow["FUNCTION_CODE"]
-                                     + " and FKITEMLANGUAGEID=" + answerRow["FKITEMLANGUAGEID"]
-                                     + " and ANSWER_CODE=" + answerRow["ANSWER_CODE"].ToString();
 
                             for (int intPar = 0, loopTo1 = checked(Parameter_View_Selected.Count - 1); intPar <= loopTo1; intPar = checked(intPar + 1))
                             {

@@ -1312,8 +1312,6 @@ Public Class use_frmPerformPractical
                             dvSortedFunctionParamInfo.RowFilter = "FUNCTION_CODE=" + dvFunctionInfo(0)("FUNCTION_CODE")
                             dvSortedFunctionParamInfo.Sort = "SERIALNO, PARAMETER_CODE"
                             dtParamValueInfo = .Tables(4)
-                            Dim dvAnswerParamValueInfo As Data.DataView = dtParamValueInfo.DefaultView
-                            dvAnswerParamValueInfo.RowFilter = "FUNCTION_CODE=" + dtStepInfo.Rows(intRow).Item("FUNCTION_CODE") + " and FKITEMLANGUAGEID=" + dtStepInfo.Rows(intRow).Item("FKITEMLANGUAGEID") + " and ANSWER_CODE=" + dtStepInfo.Rows(intRow).Item("ANSWER_CODE").ToString()
 
                             For indx As Integer = 0 To dvSortedFunctionParamInfo.Count - 1
                                 dvParamValueInfo = dtParamValueInfo.AsDataView
