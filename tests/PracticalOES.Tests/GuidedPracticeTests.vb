@@ -111,7 +111,7 @@ Public Class GuidedPracticeTests
                               {"practicalType", practiceType}, {"csFileName", caseStudy}, {"eraReturnUrl", EraReturnUrl},
                               {"r_parametrs", Parameters}, {"r_laggrID", "laggrid=12"}, {"destFilePath", Portfolio},
                               {"finalansStatus", False}, {"clicked", False}}
-                              GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(value.Key).SetValue(Nothing, value.Value)
+                              SetSession(value.Key, value.Value)
                           Next
                           Dim host As New Form With {.StartPosition = FormStartPosition.Manual, .Left = 100, .Width = 1024, .Height = 700}
                           host.Show()

@@ -60,8 +60,4 @@ Public Class OfficeCheckTests
         Assert.True(check.IsTextInHeader())
         document.Close()
     End Sub
-
-    Private Shared Sub SetSession(name As String, value As Object)
-        GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(name).SetValue(Nothing, value)
-    End Sub
 End Class

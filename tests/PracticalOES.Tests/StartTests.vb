@@ -178,4 +178,9 @@ Public Module UiThread
     Public Function Session(name As String) As Object
         Return GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
     End Function
+
+    ''' <summary>Sets a session value of the practical, as its host or a new process does.</summary>
+    Public Sub SetSession(name As String, value As Object)
+        GetType(ApplicationStart).Assembly.GetType("PracticalOES.modDeclarations").GetField(name).SetValue(Nothing, value)
+    End Sub
 End Module
