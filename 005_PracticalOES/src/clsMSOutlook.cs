@@ -721,7 +721,7 @@ namespace PracticalOES
             objNamespace = modDeclarations.interop_MSOutlook.GetNamespace("MAPI");
             fNote = objNamespace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderNotes);
             // Any command other than exactly "new", which is case-sensitive, edits the first note
-            // whose subject matches. If no note matches, Item stays null and the next line throws.
+            // whose subject matches. If no note matches, Item stays null and 0 is returned.
             if (Operators.CompareString(m_Command, "new", false) != 0)
             {
                 for (int i = 1, loopTo = fNote.Items.Count; i <= loopTo; i++)
@@ -738,6 +738,8 @@ namespace PracticalOES
                 Item = (Outlook.NoteItem)modDeclarations.interop_MSOutlook.CreateItem(Outlook.OlItemType.olNoteItem);
             }
 
+            if (Item == null)
+                return CreateNoteRet;
             // A note's subject is derived from its body, so writing the second field into Body is
             // what gives the note its searchable subject. This happens before the key is looked
             // up, but nothing is saved unless the key is found.
@@ -794,6 +796,8 @@ namespace PracticalOES
                 Item = (Outlook.MailItem)modDeclarations.interop_MSOutlook.CreateItem(Outlook.OlItemType.olMailItem);
             }
 
+            if (Item == null)
+                return CreateMailRet;
             // The subject is rewritten even for a found mail, in the casing given in the input
             // rather than the stored casing.
             Item.Subject = m_Subject;

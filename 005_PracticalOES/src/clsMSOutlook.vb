@@ -724,9 +724,10 @@ Public Class clsMSOutlook
             outlookNote = interop_MSOutlook.CreateItem(Outlook.OlItemType.olNoteItem)
         End If
 
+        ' When no existing note matched there is nothing to set, and 0 is returned.
+        If outlookNote Is Nothing Then Return 0
         ' A note's subject is derived from its body, so writing the text to Body is what lets
-        ' later lookups by subject find this note. If no existing note matched, outlookNote is
-        ' Nothing and this line throws.
+        ' later lookups by subject find this note.
         outlookNote.Body = m_subject
         'Get Property of note
         For j = 1 To outlookNote.ItemProperties.Count - 1
@@ -773,6 +774,7 @@ Public Class clsMSOutlook
             outlookMail = interop_MSOutlook.CreateItem(Outlook.OlItemType.olMailItem)
         End If
 
+        If outlookMail Is Nothing Then Return 0
         outlookMail.Subject = m_subject
 
         For j = 1 To outlookMail.ItemProperties.Count - 1

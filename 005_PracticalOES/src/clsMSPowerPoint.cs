@@ -556,10 +556,8 @@ namespace PracticalOES
                 int matches = 0;
                 for (int index = 1; index <= count; ++index)
                 {
-                    // A shape is counted when its type equals m_Type or when it is an autoshape,
-                    // so autoshapes are always counted whatever type is requested. The
-                    // non-short-circuit | evaluates both COM reads for every shape.
-                    if ((int)modDeclarations.interop_MSPowerPoint.ActivePresentation.Slides[(object)Conversion.Val(m_slideNo)].Shapes[(object)index].Type == (int)m_Type | modDeclarations.interop_MSPowerPoint.ActivePresentation.Slides[(object)Conversion.Val(m_slideNo)].Shapes[(object)index].Type == MsoShapeType.msoAutoShape)
+                    // A shape is counted when its type equals m_Type.
+                    if ((int)modDeclarations.interop_MSPowerPoint.ActivePresentation.Slides[(object)Conversion.Val(m_slideNo)].Shapes[(object)index].Type == (int)m_Type)
                         matches = checked(matches + 1);
                 }
                 // The count is cast to byte; above 255 the cast throws and the result stays 0.
@@ -1767,14 +1765,14 @@ namespace PracticalOES
         }
 
         /// <summary>
-        /// Unlike its neighbours, this takes the slide as a string and passes it straight to the
-        /// Slides indexer, which then looks the slide up by that text rather than by a number.
+        /// Unlike its neighbours, this takes the slide as a string; its number is read from it, so
+        /// the Slides indexer looks the slide up by position and not by name.
         /// </summary>
         public bool TextBoxTextAlignmentJustify(string slideNo)
         {
             try
             {
-                Microsoft.Office.Interop.PowerPoint.Slide slide = modDeclarations.interop_MSPowerPoint.ActivePresentation.Slides[slideNo];
+                Microsoft.Office.Interop.PowerPoint.Slide slide = modDeclarations.interop_MSPowerPoint.ActivePresentation.Slides[(object)Conversion.Val(slideNo)];
                 IEnumerator enumerator = slide.Shapes.GetEnumerator();
                 try
                 {

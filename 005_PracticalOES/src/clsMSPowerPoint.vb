@@ -333,10 +333,9 @@ Err_Renamed:
     End Function
 
     ''' <summary>
-    ''' Expects "slide,type", for example "2,17". It counts shapes of that MsoShapeType plus every
-    ''' autoshape (type 1). A slide with two autoshapes and one type-17 shape gives 3. Asking for
-    ''' type 1 counts each autoshape once. Because m_Type is ByRef, the caller's variable receives
-    ''' the parsed type. A missing comma, or a type above 255, is swallowed and returns 0.
+    ''' Expects "slide,type", for example "2,17". It counts shapes of that MsoShapeType. Because
+    ''' m_Type is ByRef, the caller's variable receives the parsed type. A missing comma, or a type
+    ''' above 255, is swallowed and returns 0.
     ''' </summary>
     Function ObjectCount(ByVal m_slideNo As String,
                 Optional ByRef m_Type As Byte = 0) As Byte
@@ -355,7 +354,7 @@ Err_Renamed:
             m_Type = mValue(1)
 
             For X = 1 To interop_MSPowerPoint.ActivePresentation.Slides(Val(m_slideNo)).Shapes.Count
-                If interop_MSPowerPoint.ActivePresentation.Slides(Val(m_slideNo)).Shapes(X).Type = m_Type Or interop_MSPowerPoint.ActivePresentation.Slides(Val(m_slideNo)).Shapes(X).Type = 1 Then
+                If interop_MSPowerPoint.ActivePresentation.Slides(Val(m_slideNo)).Shapes(X).Type = m_Type Then
                     mCount = mCount + 1
                 End If
             Next
@@ -1225,7 +1224,7 @@ Err_Renamed:
     Function TextBoxTextAlignmentJustify(ByVal slideNo As String) As Boolean
         Try
             Dim _slide As Microsoft.Office.Interop.PowerPoint.Slide
-            _slide = interop_MSPowerPoint.ActivePresentation.Slides(slideNo)
+            _slide = interop_MSPowerPoint.ActivePresentation.Slides(Val(slideNo))
 
             For Each _shape As Microsoft.Office.Interop.PowerPoint.Shape In _slide.Shapes
                 If _shape.Type = MsoShapeType.msoTextBox Then

@@ -1073,11 +1073,11 @@ Public Class clsMSWindows
 
         Try
 
-            Dim strReader As StreamReader = File.OpenText(My.Computer.Registry.CurrentUser.OpenSubKey("Control Panel").OpenSubKey("Desktop").GetValue("SCRNSAVE.EXE").ToString)
-            Dim objContent As Object = strReader.Read
-            strReader.Close()
+            ' The configured screen saver is the file that SCRNSAVE.EXE names; Windows paths are
+            ' compared without regard to case.
+            Dim objContent As Object = My.Computer.Registry.CurrentUser.OpenSubKey("Control Panel").OpenSubKey("Desktop").GetValue("SCRNSAVE.EXE").ToString
 
-            If strScreenSaver = objContent Then
+            If LCase(strScreenSaver) = LCase(objContent) Then
 
                 GetScreenSaver = True
 
@@ -1269,7 +1269,8 @@ Public Class clsMSWindows
 
         If File.Exists(strFile) Then
 
-            Shell(strFile, AppWinStyle.MinimizedFocus)
+            ' A document is opened by its program, as the shell opens it; Shell runs programs only.
+            Process.Start(New ProcessStartInfo(strFile) With {.WindowStyle = ProcessWindowStyle.Minimized})
 
         End If
 

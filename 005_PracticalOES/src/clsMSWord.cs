@@ -55,7 +55,9 @@ namespace PracticalOES
 				modDeclarations.interop_MSWord = Microsoft.VisualBasic.Interaction.CreateObject("Word.Application") as Word.Application;
 				modDeclarations.interop_MSWord.Visible = true;
 				// The document is opened read-only so the checks, some of which edit the document,
-				// cannot write back to the candidate's file.
+				// cannot write back to the candidate's file. A document of an earlier item is not
+				// kept when this one cannot be opened.
+				this.word = null;
 				Word.Document word = modDeclarations.interop_MSWord.Documents.Open(m_File, ReadOnly: true);
 				this.word = word;
 				// Print view at 100% is forced here. ViewMode, PageLayout and ViewZoom later
@@ -74,11 +76,12 @@ namespace PracticalOES
 			}
 			catch (Exception ex)
 			{
+				ErrorLogger objErrorLogger = new ErrorLogger();
+				objErrorLogger.WriteToErrorLog("MSWord Loading Message: " + ex.Message, "MSWord Loading Error", "ERROR");
 			}
 			finally
 			{
-				// Runs even when opening failed, so the loading form is never left showing. Errors
-				// are swallowed, and this.word keeps its previous value.
+				// Runs even when opening failed, so the loading form is never left showing.
 				My.MyProject.Forms.loading.Hide();
 			}
 		}
@@ -94,6 +97,7 @@ namespace PracticalOES
 				modDeclarations.interop_MSWord.Visible = true;
 				// Opened for writing, because the DIY flow saves the candidate's edits in
 				// CloseWordForDIY.
+				this.word = null;
 				Word.Document word = modDeclarations.interop_MSWord.Documents.Open(m_File, ReadOnly: false);
 				this.word = word;
 				modDeclarations.interop_MSWord.ActiveWindow.View.Type = Word.WdViewType.wdPrintView;
@@ -110,6 +114,8 @@ namespace PracticalOES
 			}
 			catch (Exception ex)
 			{
+				ErrorLogger objErrorLogger = new ErrorLogger();
+				objErrorLogger.WriteToErrorLog("MSWord Loading Message: " + ex.Message, "MSWord Loading Error", "ERROR");
 			}
 			finally
 			{
@@ -125,10 +131,9 @@ namespace PracticalOES
 			{
 				object missing = System.Reflection.Missing.Value;
 
-				// Close(false) discards every change, including rows rewritten by the
-				// ConvertToText checks. The COM reference is released, and GC collect and wait run
-				// before Quit, so that no wrappers still hold the document when Word is asked to
-				// exit.
+				// Close(false) discards every change. The COM reference is released, and GC
+				// collect and wait run before Quit, so that no wrappers still hold the document
+				// when Word is asked to exit.
 				if (this.word != null)
 				{
 					((Word._Document)this.word).Close(false, missing, missing);
@@ -952,7 +957,6 @@ namespace PracticalOES
 		public string CellValue(string m_Row, byte m_Col = 0)
 		{
 			object m_As;
-			string[] arr;
 			string functionReturnValue = null;
 			try
 			{
@@ -964,16 +968,11 @@ namespace PracticalOES
 				// Start the proper functionality of the function.
 				Microsoft.Office.Interop.Word.Document MSWord = modDeclarations.interop_MSWord.ActiveDocument;
 				Microsoft.Office.Interop.Word.Row tempVar = MSWord.Tables[1].Rows[Conversions.ToInteger(m_Row)];
-				object tempVar2 = "`";
-				object tempVar3 = Type.Missing;
-				// Row.ConvertToText turns the table row into plain text, with "`" between the
-				// cells, and splits that text back into cell strings. This changes the document.
-				// The checker depends on the document being closed without saving afterwards.
-				arr = Strings.Split(tempVar.ConvertToText(ref tempVar2, ref tempVar3).Text, "`");
-				// The column is taken from m_Col and is 1-based, so column 1 is arr[0]. The second
-				// part of m_Row is read into m_As but not used here. With m_Col left at 0 the
-				// index is -1, the exception is swallowed, and the result is null.
-				functionReturnValue = Conversions.ToString(arr[m_Col - 1]);
+				// The cell's text ends with its end-of-cell mark ("\r\a"), which is not part of the
+				// value. The column is taken from m_Col and is 1-based. The second part of m_Row
+				// is read into m_As but not used here. With m_Col left at 0 there is no such cell,
+				// the exception is swallowed, and the result is null.
+				functionReturnValue = tempVar.Cells[m_Col].Range.Text.TrimEnd('\r', '\a');
 			}
 			catch (Exception ex)
 			{
@@ -2054,10 +2053,10 @@ namespace PracticalOES
 		// Function to reset the default path.
 		public bool DefaultSave(string strDefaultPath)
 		{
-			// The documents path is compared case-sensitively against the lower-cased argument. It
-			// only matches when Word's stored path is already all lower case. The IIf result is
-			// passed through LCase by late binding and converted back to a boolean.
-			bool functionReturnValue = Conversions.ToBoolean(NewLateBinding.LateGet(null, typeof(Strings), "LCase", new object[] { Microsoft.VisualBasic.Interaction.IIf(Operators.CompareString(modDeclarations.interop_MSWord.Options.DefaultFilePath[Word.WdDefaultFilePath.wdDocumentsPath], Strings.LCase(strDefaultPath), false) == 0, true, false) }, null, null, null));
+			// The documents path and the argument are both lower-cased before they are compared.
+			// The IIf result is passed through LCase by late binding and converted back to a
+			// boolean.
+			bool functionReturnValue = Conversions.ToBoolean(NewLateBinding.LateGet(null, typeof(Strings), "LCase", new object[] { Microsoft.VisualBasic.Interaction.IIf(Operators.CompareString(Strings.LCase(modDeclarations.interop_MSWord.Options.DefaultFilePath[Word.WdDefaultFilePath.wdDocumentsPath]), Strings.LCase(strDefaultPath), false) == 0, true, false) }, null, null, null));
 			// The default path is reset after it is read, so a second call compares against the
 			// reset value.
 			modDeclarations.interop_MSWord.Options.DefaultFilePath[Word.WdDefaultFilePath.wdDocumentsPath] = @"c:\";
@@ -2502,15 +2501,10 @@ namespace PracticalOES
 				m_As = RuntimeHelpers.GetObjectValue(NewLateBinding.LateIndexGet(m_As, new object[] { 1 }, null));
 				Microsoft.Office.Interop.Word.Document MSWord = modDeclarations.interop_MSWord.ActiveDocument;
 				Microsoft.Office.Interop.Word.Row tempVar = MSWord.Tables[1].Rows[Conversions.ToInteger(m_Row)];
-				object tempVar2 = "`";
-				object tempVar3 = Type.Missing;
-				// As in CellValue, converting the row rewrites it as text in the document. The
-				// split yields one string per cell.
-				string[] arr = Strings.Split(tempVar.ConvertToText(ref tempVar2, ref tempVar3).Text, "`");
-				// Here the second part of the argument is a 0-based index into the cells, so "2,0"
-				// reads the first cell of row 2. This is unlike CellValue, where the column is
-				// 1-based.
-				functionReturnValue = arr[Conversions.ToInteger(m_As)];
+				// The cell is read as in CellValue. Here the second part of the argument is a
+				// 0-based index into the cells, so "2,0" reads the first cell of row 2. This is
+				// unlike CellValue, where the column is 1-based.
+				functionReturnValue = tempVar.Cells[Conversions.ToInteger(m_As) + 1].Range.Text.TrimEnd('\r', '\a');
 			}
 			catch (Exception ex)
 			{

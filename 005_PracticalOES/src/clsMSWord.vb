@@ -34,7 +34,9 @@ Public Class clsMSWord
             interop_MSWord = CreateObject("Word.Application")
             interop_MSWord.Visible = True
             ' The third argument is ReadOnly, so the file cannot be saved over during inspection.
-            ' OpenMSWordForDIY passes False instead.
+            ' OpenMSWordForDIY passes False instead. A document of an earlier item is not kept
+            ' when this one cannot be opened.
+            m_Doc = Nothing
             m_Doc = interop_MSWord.Documents.Open(m_File, , True)
             ' Print layout at 100% gives the later view and zoom checks a known starting state.
             interop_MSWord.ActiveWindow.View.Type = Word.WdViewType.wdPrintView
@@ -49,9 +51,10 @@ Public Class clsMSWord
             End If
             interop_MSWord.Activate()
         Catch ex As Exception
+            Dim errlogger As New ErrorLogger
+            errlogger.WriteToErrorLog("MSWord Loading Message: " + ex.Message, "MSWord Loading Error", "ERROR")
         Finally
-            ' This runs even when opening failed. The error itself is swallowed, so a missing file
-            ' leaves m_Doc as it was, with no message.
+            ' This runs even when opening failed.
             loading.Hide()
         End Try
     End Sub
@@ -61,6 +64,7 @@ Public Class clsMSWord
             interop_MSWord = CreateObject("Word.Application")
             interop_MSWord.Visible = True
             ' The document is opened writable so CloseWordForDIY can save the candidate's work.
+            m_Doc = Nothing
             m_Doc = interop_MSWord.Documents.Open(m_File, , False)
             interop_MSWord.ActiveWindow.View.Type = Word.WdViewType.wdPrintView
             interop_MSWord.ActiveWindow.View.Zoom.Percentage = 100
@@ -72,6 +76,8 @@ Public Class clsMSWord
             End If
             interop_MSWord.Activate()
         Catch ex As Exception
+            Dim errlogger As New ErrorLogger
+            errlogger.WriteToErrorLog("MSWord Loading Message: " + ex.Message, "MSWord Loading Error", "ERROR")
         Finally
             loading.Hide()
         End Try
@@ -589,11 +595,9 @@ Public Class clsMSWord
             m_Cell = strArray(1)
             'SAME CODE WORKS IN GETING TEXT FROM CELL(Row, Col)
             With interop_MSWord.ActiveDocument.Tables(1).Rows(CInt(m_Row))
-                ' ConvertToText changes the document itself: this row of the first table is turned
-                ' into plain text with its cells joined by backticks. Later table checks therefore
-                ' see a table without this row. A cell that contains a backtick shifts every
-                ' following index. The column here is m_Cell - 1, so the column is 1-based.
-                CellValue = Split(.ConvertToText("`").Text, "`")(m_Cell - 1)
+                ' The cell's text ends with its end-of-cell mark (Chr(13) & Chr(7)), which is not
+                ' part of the value. The column here is m_Cell, so the column is 1-based.
+                CellValue = .Cells(m_Cell).Range.Text.TrimEnd(Chr(13), Chr(7))
             End With
         Catch ex As Exception
         End Try
@@ -1221,8 +1225,8 @@ Public Class clsMSWord
     End Function
     Public Function DefaultSave(ByVal strDefaultPath As String) As Boolean
         ' LCase turns the IIf Boolean into "true" or "false", which converts back to the Boolean
-        ' result. Only the argument is lower-cased before the comparison.
-        DefaultSave = LCase(IIf(interop_MSWord.Options(Word.WdDefaultFilePath.wdDocumentsPath) = LCase(strDefaultPath), True, False))
+        ' result. Both paths are lower-cased before the comparison.
+        DefaultSave = LCase(IIf(LCase(interop_MSWord.Options(Word.WdDefaultFilePath.wdDocumentsPath)) = LCase(strDefaultPath), True, False))
         ' Afterwards the documents path is set to "c:\" whatever it was before, so each check
         ' starts from the same value.
         interop_MSWord.Options(Word.WdDefaultFilePath.wdDocumentsPath) = "c:\"
@@ -1453,11 +1457,10 @@ Public Class clsMSWord
 
             ' SAME CODE WORKS IN GETING TEXT FROM CELL(Row, Col)
             With interop_MSWord.ActiveDocument.Tables(1).Rows(CInt(m_Row))
-                ' This uses the same ConvertToText conversion as CellValue, so it also alters the
-                ' document. Here the index is the second part of the "row,col" string and is
-                ' 0-based, so "2,0" gives the first cell of row 2. Any error, including an index
-                ' past the last cell, returns "A".
-                Return Split(.ConvertToText("`").Text, "`")(m_Cell)
+                ' The cell is read as in CellValue. Here the index is the second part of the
+                ' "row,col" string and is 0-based, so "2,0" gives the first cell of row 2. Any
+                ' error, including an index past the last cell, returns "A".
+                Return .Cells(m_Cell + 1).Range.Text.TrimEnd(Chr(13), Chr(7))
             End With
         Catch ex As Exception
             Return "A"

@@ -2,7 +2,6 @@
 // Shading, Borders and Border. Each keeps what is set on it.
 using System;
 using System.Collections.Generic;
-using System.Linq;
 using System.Runtime.CompilerServices;
 
 namespace Microsoft.Office.Interop.Word
@@ -37,30 +36,12 @@ namespace Microsoft.Office.Interop.Word
     public class Rows : WordCollection<Row>
     {
         public int HeadingFormat { get; set; }
-
-        public new Row Add()
-        {
-            Row row = base.Add();
-            row.owner = this;
-            return row;
-        }
     }
 
     public class Row
     {
-        internal Rows owner;
-
         public Cells Cells { get; } = new Cells();
         public float Height { get; set; }
-
-        /// <summary>Turns the row into text, as Word does: the cell texts joined by the separator, ending with a paragraph mark; the row leaves the table.</summary>
-        public Range ConvertToText(object Separator = null, object NestedTables = null)
-        {
-            string separator = WordError.Given(Separator) ? Convert.ToString(Separator) : "\t";
-            string text = string.Join(separator, Cells.items.Select(c => c.Range.Text.TrimEnd('\r', (char)7))) + "\r";
-            owner?.items.Remove(this);
-            return new Range { Text = text };
-        }
     }
 
     public class Columns : WordCollection<Column>
