@@ -55,9 +55,7 @@ Public Class OfficeCheckTests
 
     <Fact>
     Public Sub WordHeaderCheckFindsNoTextInAHeaderOfOnlyItsParagraphMark()
-        Dim wordApp As New Word.Application()
-        SetSession("interop_MSWord", wordApp)
-        Dim document = wordApp.Documents.Add()
+        Dim document = NewWordDocument()
         Dim header = document.Sections(1).Headers(Word.WdHeaderFooterIndex.wdHeaderFooterPrimary).Range
         Dim check As New clsMSWord()
 
@@ -87,9 +85,7 @@ Public Class OfficeCheckTests
 
     <Fact>
     Public Sub WordTableChecksReadTheCellsAndLeaveTheTableWhole()
-        Dim wordApp As New Word.Application()
-        SetSession("interop_MSWord", wordApp)
-        Dim document = wordApp.Documents.Add()
+        Dim document = NewWordDocument()
         Dim table = document.Tables.Add(document.Range(), 2, 2)
         table.Cell(2, 1).Range.Text = "450"
         table.Cell(2, 2).Range.Text = "Pune"
@@ -110,4 +106,13 @@ Public Class OfficeCheckTests
         Assert.True(New clsMSWindows().GetScreenSaver("C:\Windows\System32\Mystify.scr"))
         desktop.DeleteValue("SCRNSAVE.EXE")
     End Sub
+
+    ''' <summary>
+    ''' A new document in a Word of its own, which the checks read as the practical's Word.
+    ''' </summary>
+    Private Shared Function NewWordDocument() As Word.Document
+        Dim wordApp As New Word.Application()
+        SetSession("interop_MSWord", wordApp)
+        Return wordApp.Documents.Add()
+    End Function
 End Class
